@@ -1,0 +1,63 @@
+''' <summary>
+''' The main window: an MDI parent whose menu and toolbar open the program's windows.
+''' Globaldata's isopen flags keep each window from opening twice.
+''' </summary>
+Public Class Main
+
+    ''' <summary>
+    ''' Shows a window inside this one. With lockMenus the menu and toolbar stay off until the
+    ''' window's FormClosing turns them back on.
+    ''' </summary>
+    Private Sub showChild(ByVal child As Form, ByVal lockMenus As Boolean)
+        child.MdiParent = Me
+        If lockMenus Then
+            MenuStrip.Enabled = False
+            ToolStrip.Enabled = False
+        End If
+        child.Show()
+    End Sub
+
+    Private Sub mnuComplete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuComplete.Click, ToolStripButtonComplete.Click
+        If Not isopenCompleteProcess Then
+            isopenCompleteProcess = True
+            Dim jobs As New finishedJobs
+            AddHandler jobs.FormClosed, Sub() isopenCompleteProcess = False
+            showChild(jobs, True)
+        End If
+    End Sub
+
+    Private Sub mnuIncomplete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIncomplete.Click, ToolStripButtonIncomplete.Click
+        If Not isopenIncompleteProcess Then
+            isopenIncompleteProcess = True
+            Dim jobs As New unfinishedJobs
+            Globaldata.frm = jobs
+            Globaldata.frmIncomplete = jobs
+            AddHandler jobs.FormClosed, Sub() isopenIncompleteProcess = False
+            showChild(jobs, False)
+        Else
+            frmIncomplete.Activate()
+        End If
+    End Sub
+
+    Private Sub mnuDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDefault.Click, ToolStripButtonDefault.Click
+        If Not isopenGeneralSettings Then
+            isopenGeneralSettings = True
+            Dim settings As New generalSettings
+            AddHandler settings.FormClosed, Sub() isopenGeneralSettings = False
+            showChild(settings, True)
+        End If
+    End Sub
+
+    Private Sub mnuKeywordCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuKeywordCheck.Click
+        showChild(New Form1, False)
+    End Sub
+
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click, ToolStripButtonHelp.Click
+        Dim about As New Aboutus
+        about.ShowDialog(Me)
+    End Sub
+
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
+        Me.Close()
+    End Sub
+End Class
