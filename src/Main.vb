@@ -17,6 +17,42 @@ Public Class Main
         child.Show()
     End Sub
 
+    ''' <summary>
+    ''' Turns off what crawler.enableMenus turns back on when its window closes.
+    ''' </summary>
+    Public Sub lockCrawlMenus()
+        For Each item As ToolStripItem In New ToolStripItem() {mnuSitemapIndex, mnuExisting, ProcessesToolMenu, ToolsMenu, HelpMenu, mnuExit, ToolStripButtonComplete, ToolStripButtonDefault, ToolStripButtonIncomplete, ToolStripButtonIndex, ToolStripButtonHelp}
+            item.Enabled = False
+        Next
+    End Sub
+
+    Private Sub mnuNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNew.Click, ToolStripButtonNew.Click
+        If Not isopenSitemapConfiguration Then
+            isopenSitemapConfiguration = True
+            Dim config As New SitemapConfiguration
+            AddHandler config.FormClosed, Sub() isopenSitemapConfiguration = False
+            showChild(config, False)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Asks for a project's sitemapconfig.xml and opens its settings with the title fixed.
+    ''' </summary>
+    Private Sub mnuExisting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExisting.Click
+        If Not isopenChangeExisting Then
+            Dim dlg As New OpenFileDialog
+            dlg.InitialDirectory = SitemapConfiguration.workingFolder()
+            dlg.Filter = "Project settings (sitemapconfig.xml)|sitemapconfig.xml"
+            If dlg.ShowDialog(Me) = DialogResult.OK Then
+                isopenChangeExisting = True
+                Dim config As New SitemapConfiguration
+                config.Tag = dlg.FileName
+                AddHandler config.FormClosed, Sub() isopenChangeExisting = False
+                showChild(config, False)
+            End If
+        End If
+    End Sub
+
     Private Sub mnuComplete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuComplete.Click, ToolStripButtonComplete.Click
         If Not isopenCompleteProcess Then
             isopenCompleteProcess = True

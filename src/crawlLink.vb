@@ -199,6 +199,10 @@ Public Class crawlLink
 
         Catch ex As Exception
             log.write("Exception in download " & ex.Message, logFileLocation)
+        Finally
+            ' A response that is not read, such as a PDF, still holds its connection until it is
+            ' closed, and later requests to the host then wait for one.
+            If webresponse IsNot Nothing Then webresponse.Close()
         End Try
 
         Return All

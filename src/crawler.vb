@@ -236,9 +236,9 @@ Public Class crawler
             btnResume.Enabled = True
             btnAbort.Enabled = True
             btnExit.Enabled = True
-            ' A thread blocked in a download reports WaitSleepJoin rather than Running, so it is
-            ' not suspended here.
-            If th.ThreadState = ThreadState.Running Then
+            ' A thread blocked in a download reports WaitSleepJoin rather than Running, and is
+            ' suspended too, once the download returns.
+            If th.IsAlive Then
                 th.Suspend()
             End If
 
@@ -263,7 +263,7 @@ Public Class crawler
             btnExit.Enabled = False
 
             Timer1.Start()
-            If th.ThreadState = ThreadState.Suspended Then
+            If (th.ThreadState And (ThreadState.Suspended Or ThreadState.SuspendRequested)) <> 0 Then
                 th.Resume()
             End If
         Catch ex As Exception
@@ -439,6 +439,8 @@ Public Class crawler
         Try
             startingUri = New Uri(baseUri)
             linkList.Add(startingUri)
+            ' Without the HTML sitemap, links are written when found, and nothing finds this one.
+            If Not ishtmlsitemap Then saveProcessedLinks(startingUri.ToString)
             linkCount += 1
             linkThread.SetPageTitle = Me.PageTitle
             linkThread.AddKeywordToPageTitle = Me.useKeysWithTitle
@@ -537,8 +539,8 @@ Public Class crawler
     ''' <summary>
     ''' If the abort flag is set, currentLink is not advanced and no further link is handed to
     ''' linkThread, so the crawl stops after the current page. Links for which check returns True
-    ''' are written to sitemap.xml and skipped without being fetched. When no links remain, nothing
-    ''' more is scheduled.
+    ''' are written to sitemap.xml and skipped without being fetched. When no links remain, or
+    ''' checkLink_Count says Max. links is reached, nothing more is scheduled.
     ''' </summary>
     Private Sub linkThread_processDone(ByVal result As Integer) Handles linkThread.processDone
         Try
@@ -560,7 +562,7 @@ Public Class crawler
 
             ' Handing the next address to linkThread keeps the crawl going one page at a time,
             ' driven by this event.
-            If linkList.Count > currentLink Then
+            If linkList.Count > currentLink AndAlso Not checkLink_Count() Then
                 linkCount += 1
                 linkThread.SetUri = linkList(currentLink).ToString
                 Return
@@ -1148,17 +1150,15 @@ Public Class crawler
             Catch ex As Exception
                 log.write(ex.Message, configfilelocation)
             End Try
-            If strHtml <> "" Then
-                ' New rows go before the first "</table>", two rows per page: a linked title, then
-                ' the description. If the file has no "</table>", IndexOf returns -1, Insert
-                ' throws, and the file is left unchanged.
-                strHtml = strHtml.Insert(strHtml.IndexOf("</table>"), "<tr><td><a href='" + WebUtility.HtmlEncode(loc) + "'>" + WebUtility.HtmlEncode(title.Trim) + "</a></td></tr>" + vbNewLine + "<tr><td>" + WebUtility.HtmlEncode(description.Trim) + "</td></tr>" + vbNewLine)
-
-            Else
+            If strHtml = "" Then
                 strHtml = "<html>" + vbNewLine + "<head>" + vbNewLine + "<title>" + WebUtility.HtmlEncode(projecttitle) + "</title>" + vbNewLine + "</head>" + vbNewLine + "<body>" + vbNewLine + "<table>" + vbNewLine + "</table>" + vbNewLine + "</body>" + vbNewLine + "</html>"
             End If
+            ' New rows go before the first "</table>", two rows per page: a linked title, then
+            ' the description. If the file has no "</table>", IndexOf returns -1, Insert
+            ' throws, and the file is left unchanged.
+            strHtml = strHtml.Insert(strHtml.IndexOf("</table>"), "<tr><td><a href='" + WebUtility.HtmlEncode(loc) + "'>" + WebUtility.HtmlEncode(title.Trim) + "</a></td></tr>" + vbNewLine + "<tr><td>" + WebUtility.HtmlEncode(description.Trim) + "</td></tr>" + vbNewLine)
             ' OpenWrite does not truncate. The text only ever grows here (a row insert or the
-            ' initial skeleton), so no stale tail is left behind.
+            ' skeleton of a new file), so no stale tail is left behind.
             Dim writer As StreamWriter = New StreamWriter(File.OpenWrite(configfilelocation + "\sitemap.html"))
             writer.Write(strHtml)
             writer.Close()

@@ -217,7 +217,7 @@ Public Class oldcrawler
     End Sub
 
     ''' <summary>
-    ''' Suspend is called only on a running thread. The link at currentLink and the remaining queue
+    ''' Suspend is called on a live thread, also one blocked in a download. The link at currentLink and the remaining queue
     ''' are saved, so a later resume knows where it stopped.
     ''' </summary>
     Private Sub btnPause_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPause.Click
@@ -227,7 +227,7 @@ Public Class oldcrawler
             btnResume.Enabled = True
             btnAbort.Enabled = True
             btnExit.Enabled = True
-            If th.ThreadState = Threading.ThreadState.Running Then
+            If th.IsAlive Then
                 th.Suspend()
             End If
             Timer1.Stop()
@@ -246,7 +246,7 @@ Public Class oldcrawler
             btnAbort.Enabled = True
             btnExit.Enabled = False
             Timer1.Start()
-            If th.ThreadState = Threading.ThreadState.Suspended Then
+            If (th.ThreadState And (Threading.ThreadState.Suspended Or Threading.ThreadState.SuspendRequested)) <> 0 Then
                 th.Resume()
             End If
         Catch ex As Exception
@@ -445,6 +445,8 @@ Public Class oldcrawler
             startingUri = New Uri(baseUri)
 
             linkList.Add(startingUri)
+            ' Without the HTML sitemap, links are written when found, and nothing finds this one.
+            If Not ishtmlsitemap Then saveProcessedLinks(startingUri.ToString)
             linkCount += 1
             linkThread.SetPageTitle = PageTitle
             linkThread.AddKeywordToPageTitle = useKeysWithTitle
@@ -555,8 +557,9 @@ Public Class oldcrawler
 
     ''' <summary>
     ''' Skips every queued link that check rejects, still recording it in sitemap.xml, and hands the
-    ''' first crawlable one to linkThread. When the list is used up nothing is handed on and the
-    ''' crawl ends. Once flagThreadAborted is set, this handler no longer advances.
+    ''' first crawlable one to linkThread. When the list is used up, or checkLink_Count says Max.
+    ''' links is reached, nothing is handed on and the crawl ends. Once flagThreadAborted is set,
+    ''' this handler no longer advances.
     ''' </summary>
     Private Sub linkThread_processDone(ByVal result As Integer) Handles linkThread.processDone
         Try
@@ -573,7 +576,7 @@ Public Class oldcrawler
                         Exit While
                     End If
                 End While
-                If linkList.Count > currentLink Then
+                If linkList.Count > currentLink AndAlso Not checkLink_Count() Then
 
                     linkCount += 1
                     linkThread.SetUri = linkList(currentLink).ToString
@@ -1177,13 +1180,7 @@ Public Class oldcrawler
             Catch ex As Exception
                 log.write(ex.Message, configfilelocation)
             End Try
-            If content <> "" Then
-                ' If the file has text but no "</table>", IndexOf returns -1, Insert throws, and
-                ' the catch logs it, leaving the file unchanged.
-                content = content.Insert(content.IndexOf("</table>"), "<tr><td><a href='" & WebUtility.HtmlEncode(loc) & "'>" & WebUtility.HtmlEncode(title.Trim) & "</a></td></tr>" & ControlChars.CrLf & _
-                                                                                              "<tr><td>" & WebUtility.HtmlEncode(description.Trim) & "</td></tr>" & ControlChars.CrLf)
-
-            Else
+            If content = "" Then
                 content = "<html>" & ControlChars.CrLf & _
                 "<head>" & ControlChars.CrLf & _
                 "<title>" & projecttitle & "</title>" & ControlChars.CrLf & _
@@ -1194,6 +1191,10 @@ Public Class oldcrawler
                 "</body>" & ControlChars.CrLf & _
             "</html>"
             End If
+            ' If the file has text but no "</table>", IndexOf returns -1, Insert throws, and
+            ' the catch logs it, leaving the file unchanged.
+            content = content.Insert(content.IndexOf("</table>"), "<tr><td><a href='" & WebUtility.HtmlEncode(loc) & "'>" & WebUtility.HtmlEncode(title.Trim) & "</a></td></tr>" & ControlChars.CrLf & _
+                                                                                              "<tr><td>" & WebUtility.HtmlEncode(description.Trim) & "</td></tr>" & ControlChars.CrLf)
 
             ' Inserting only lengthens the content, so OpenWrite without truncation overwrites the
             ' whole old file.

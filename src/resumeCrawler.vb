@@ -211,7 +211,7 @@ Public Class resumeCrawler
             Dim reader As StreamReader
             If System.IO.File.Exists(configfilelocation & "\unprocessed.txt") Then
                 reader = New StreamReader(System.IO.File.OpenRead(configfilelocation & "\unprocessed.txt"))
-                strLines = reader.ReadToEnd().Split(ControlChars.Cr)
+                strLines = reader.ReadToEnd().Split(ControlChars.Cr, ControlChars.Lf)
                 For Each strline In strLines
                     If Not strline Is Nothing AndAlso strline <> String.Empty Then
                         linkList.Add(New Uri(strline, UriKind.RelativeOrAbsolute))
@@ -275,7 +275,7 @@ Public Class resumeCrawler
             BtnResume.Enabled = True
             BtnAbort.Enabled = True
             BtnExit.Enabled = True
-            If th.ThreadState = System.Threading.ThreadState.Running Then
+            If th.IsAlive Then
                 th.Suspend()
             End If
             Timer1.Stop()
@@ -297,7 +297,7 @@ Public Class resumeCrawler
             BtnExit.Enabled = False
             'resume the thread and timer again
             Timer1.Start()
-            If th.ThreadState = System.Threading.ThreadState.Suspended Then
+            If (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then
                 th.Resume()
             End If
         Catch ex As Exception
@@ -621,7 +621,7 @@ Public Class resumeCrawler
     ''' Moves past the page just crawled, then skips every following link that check rejects.
     ''' Skipped links are still written to sitemap.xml but are never fetched. The first link that
     ''' passes is handed to the crawler, which later raises processDone again. When the list runs
-    ''' out, no new Uri is set and the chain of pages ends.
+    ''' out, or checkLink_Count says Max. links is reached, no new Uri is set and the chain ends.
     ''' </summary>
     Private Sub linkThread_processDone(ByVal result As Integer) Handles linkThread.processDone
         Try
@@ -635,7 +635,7 @@ Public Class resumeCrawler
                 currentLink = currentLink + 1
             Loop
 
-            If linkList.Count > currentLink Then
+            If linkList.Count > currentLink AndAlso Not checkLink_Count() Then
                 linkCount = linkCount + 1
                 linkThread.SetUri = linkList(currentLink).ToString
             End If
@@ -1257,12 +1257,10 @@ Public Class resumeCrawler
             Catch ex As Exception
                 log.write(ex.Message, configfilelocation)
             End Try
-            If content <> "" Then
-
-                content = content.Insert(content.IndexOf("</body>"), "<p><a href='" & WebUtility.HtmlEncode(loc) & "'>" & WebUtility.HtmlEncode(title.Trim()) & "</a><br>" & WebUtility.HtmlEncode(description.Trim()) & "</p>")
-            Else
+            If content = "" Then
                 content = "<html><head><title>HTML Sitemap</title></head><body></body></html>"
             End If
+            content = content.Insert(content.IndexOf("</body>"), "<p><a href='" & WebUtility.HtmlEncode(loc) & "'>" & WebUtility.HtmlEncode(title.Trim()) & "</a><br>" & WebUtility.HtmlEncode(description.Trim()) & "</p>")
             Dim wr As StreamWriter = New StreamWriter(File.OpenWrite(configfilelocation & "\sitemap.html"))
             wr.Write(content)
             wr.Close()

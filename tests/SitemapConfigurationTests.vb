@@ -1,0 +1,111 @@
+Imports System.Reflection
+
+''' <summary>
+''' New sitemap: the settings window writes sitemapconfig.xml and opens a crawler with the same
+''' settings. The working folder is set in workingfolder.xml where the program keeps it.
+''' </summary>
+Public Class SitemapConfigurationTests
+    Implements IDisposable
+
+    Private ReadOnly folderFile As String = Path.Combine(Application.StartupPath, "workingfolder.xml")
+    Private ReadOnly working As String = Path.Combine(Path.GetTempPath(), "working-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(working)
+        File.WriteAllText(folderFile, "<?xml version=""1.0""?><root><workingfolder>" & working & "</workingfolder></root>")
+    End Sub
+
+    Friend Shared Function field(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+    End Function
+
+    Friend Shared Sub invoke(ByVal target As Object, ByVal name As String)
+        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the window as a user would and presses Start. Returns the crawler window it opens.
+    ''' </summary>
+    Friend Shared Function startProject(ByVal title As String, ByVal url As String, ByVal maxlinks As Integer) As crawler
+        Using config As New SitemapConfiguration
+            config.Show()
+            config.txtTitle.Text = title
+            config.txtUrl.Text = url
+            config.cmbLocal.SelectedItem = "No"
+            config.txtDomain.Text = "example.org"
+            config.chkObeyRobots.Checked = True
+            config.chkQueryString.Checked = True
+            config.udTimeOut.Value = 7
+            config.udMaxLink.Value = maxlinks
+            config.dtUpdated.Value = New DateTime(2026, 3, 4)
+            config.udFrequency.SelectedItem = "Weekly"
+            config.udPriority.Value = 0.8D
+            config.lstIgnoreLinks.Items.Add("private")
+            config.txtIgnoreExt.Text = ".pdf"
+            config.chkHtmlSitemap.Checked = True
+            config.txtKeywords.Text = "seo,web"
+            config.udChars.Value = 80
+            config.cmbPageTitle.SelectedItem = "Heading tag's text"
+            config.chkUpload.Checked = True
+            config.txtHost.Text = "ftp://127.0.0.1:2121"
+            config.txtUser.Text = "user"
+            config.txtPassword.Text = "secret"
+            config.txtPort.Text = "2121"
+            config.btnStart.PerformClick()
+        End Using
+        Return Global.AldaNia.My.MyProject.Forms.Main.MdiChildren.OfType(Of crawler)().Single()
+    End Function
+
+    <Fact>
+    Public Sub StartWritesWhatResumeCrawlerReads()
+        Dim crawl As crawler = startProject("shop", "http://127.0.0.1:1/index.html", 25)
+        Dim folder As String = working & "\shop"
+        Assert.Equal(folder, field(crawl, "configfilelocation"))
+        Using reader As New resumeCrawler
+            reader.Tag = folder
+            reader.Show()
+            Dim expected As New Dictionary(Of String, Object) From {
+                {"projecttitle", "shop"}, {"baseUri", "http://127.0.0.1:1/index.html"}, {"islocal", False},
+                {"domainname", "example.org"}, {"robots", True}, {"nofollow", False}, {"useQuery", True},
+                {"includeExternal", False}, {"timeOut", 7}, {"modDate", "2026-03-04"}, {"freq", "Weekly"},
+                {"linkPriority", "0.8"}, {"totalLinksToCrawl", 25}, {"ishtmlsitemap", True},
+                {"htmlkeywords", "seo,web"}, {"totalChars", 80}, {"PageTitle", "Heading tag's text"},
+                {"useKeysWithTitle", False}, {"useMeta", False}, {"isftpupload", True},
+                {"strhost", "ftp://127.0.0.1:2121"}, {"struser", "user"}, {"strpassword", "secret"},
+                {"strport", "2121"}, {"autoPing", False}}
+            For Each setting In expected
+                Assert.Equal(setting.Key & "=" & setting.Value.ToString, setting.Key & "=" & field(reader, setting.Key).ToString)
+            Next
+            Assert.Equal(New Object() {"private"}, CType(field(reader, "hstblUnwantedLink"), Hashtable).Keys.Cast(Of Object).ToArray())
+            Assert.Equal(New Object() {".pdf"}, CType(field(reader, "hstblUnwantedLinkExt"), Hashtable).Keys.Cast(Of Object).ToArray())
+        End Using
+        crawl.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CrawlStopsAtMaxLinks()
+        Dim pages As New Dictionary(Of String, String)
+        For i As Integer = 1 To 5
+            pages.Add("/p" & i & ".html", "<html><title>Page " & i & "</title><a href=""p" & (i + 1) & ".html"">next</a></html>")
+        Next
+        Using site As New TestSite(pages)
+            Dim crawl As crawler = startProject("max", site.Root & "p1.html", 3)
+            invoke(crawl, "createSitemap")
+            invoke(crawl, "startCrawlLink")
+            Dim doc As New XmlDocument
+            doc.Load(working & "/max/sitemap.xml")
+            Dim locs As New List(Of String)
+            For Each loc As XmlNode In doc.SelectNodes("//loc")
+                locs.Add(loc.InnerText)
+            Next
+            Assert.Equal(New String() {site.Root & "p1.html", site.Root & "p2.html", site.Root & "p3.html"}, locs.ToArray())
+            crawl.Close()
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Globaldata.currentThreadCount = 0
+        File.Delete(folderFile)
+        Directory.Delete(working, True)
+    End Sub
+End Class
