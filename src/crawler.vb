@@ -169,6 +169,8 @@ Public Class crawler
     End Sub
 
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
+        If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         linkList.Clear()
 
         If Not (linkThread Is Nothing) Then
@@ -539,7 +541,8 @@ Public Class crawler
     ''' <summary>
     ''' If the abort flag is set, currentLink is not advanced and no further link is handed to
     ''' linkThread, so the crawl stops after the current page. Links for which check returns True
-    ''' are written to sitemap.xml and skipped without being fetched. When no links remain, or
+    ''' are skipped without being fetched, and written to sitemap.xml here with the HTML sitemap on
+    ''' (without it they were written when found). When no links remain, or
     ''' checkLink_Count says Max. links is reached, nothing more is scheduled.
     ''' </summary>
     Private Sub linkThread_processDone(ByVal result As Integer) Handles linkThread.processDone
@@ -555,7 +558,7 @@ Public Class crawler
                     Exit While
                 Else
 
-                    saveProcessedLinks(linkList(currentLink).ToString)
+                    If ishtmlsitemap Then saveProcessedLinks(linkList(currentLink).ToString)
                     currentLink += 1
                 End If
             End While

@@ -167,6 +167,8 @@ Public Class oldcrawler
     ''' menus are re-enabled for the next process.
     ''' </summary>
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
+        If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         linkList.Clear()
         If Not linkThread Is Nothing Then
             linkThread.close()
@@ -208,7 +210,6 @@ Public Class oldcrawler
             btnAbort.Enabled = True
             btnExit.Enabled = False
             Timer1.Start()
-            ' Once set, Exit keeps the project folder.
             playFlag = True
             th = New System.Threading.Thread(AddressOf start)
             th.Start()
@@ -278,20 +279,9 @@ Public Class oldcrawler
     End Sub
 
     ''' <summary>
-    ''' When no crawl was ever started in this window, the whole project folder and its contents are
-    ''' deleted. Delete failures are ignored.
+    ''' The project exists already, so its folder is kept even when no crawl was started.
     ''' </summary>
     Private Sub BtnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExit.Click
-        If playFlag = False Then
-            If System.IO.Directory.Exists(configfilelocation) Then
-                Try
-                    System.IO.Directory.Delete(configfilelocation, True)
-                Catch ex As Exception
-
-                End Try
-
-            End If
-        End If
         Me.Close()
     End Sub
 
@@ -556,7 +546,8 @@ Public Class oldcrawler
     End Sub
 
     ''' <summary>
-    ''' Skips every queued link that check rejects, still recording it in sitemap.xml, and hands the
+    ''' Skips every queued link that check rejects, recording it in sitemap.xml with the HTML sitemap
+    ''' on (without it, it was recorded when found), and hands the
     ''' first crawlable one to linkThread. When the list is used up, or checkLink_Count says Max.
     ''' links is reached, nothing is handed on and the crawl ends. Once flagThreadAborted is set,
     ''' this handler no longer advances.
@@ -569,7 +560,7 @@ Public Class oldcrawler
                 While linkList.Count > currentLink
 
                     If check(linkList(currentLink)) Then
-                        saveProcessedLinks(linkList(currentLink).ToString)
+                        If ishtmlsitemap Then saveProcessedLinks(linkList(currentLink).ToString)
 
                         currentLink += 1
                     Else

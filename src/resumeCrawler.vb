@@ -77,6 +77,8 @@ Public Class resumeCrawler
     ''' </summary>
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
+            ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
+            If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
             linkList.Clear()
             If Not linkThread Is Nothing Then
                 linkThread.close()

@@ -103,6 +103,26 @@ Public Class SitemapConfigurationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ChangeExistingFillsTheWindowFromTheProject()
+        Dim crawl As crawler = startProject("shop", "http://127.0.0.1:1/index.html", 25)
+        Using config As New SitemapConfiguration
+            config.Tag = working & "\shop\sitemapconfig.xml"
+            config.Show()
+            Assert.True(config.txtTitle.ReadOnly)
+            Dim shown As String() = {config.txtTitle.Text, config.txtUrl.Text, config.cmbLocal.SelectedItem, config.txtDomain.Text,
+                config.chkObeyRobots.Checked, config.chkNoFollow.Checked, config.chkQueryString.Checked, config.udTimeOut.Value,
+                config.udMaxLink.Value, config.dtUpdated.Value.ToString("yyyy-MM-dd"), config.udFrequency.SelectedItem, config.udPriority.Value,
+                config.lstIgnoreLinks.Items(0), config.txtIgnoreExt.Text, config.chkHtmlSitemap.Checked, config.txtKeywords.Text,
+                config.udChars.Value, config.cmbPageTitle.SelectedItem, config.chkUpload.Checked, config.txtHost.Text,
+                config.txtUser.Text, config.txtPassword.Text, config.txtPort.Text, config.chkPing.Checked}
+            Assert.Equal(New String() {"shop", "http://127.0.0.1:1/index.html", "No", "example.org", "True", "False", "True", "7",
+                "25", "2026-03-04", "Weekly", "0.8", "private", ".pdf", "True", "seo,web", "80", "Heading tag's text", "True",
+                "ftp://127.0.0.1:2121", "user", "secret", "2121", "False"}, shown)
+        End Using
+        crawl.Close()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Globaldata.currentThreadCount = 0
         File.Delete(folderFile)
