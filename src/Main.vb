@@ -53,6 +53,15 @@ Public Class Main
         End If
     End Sub
 
+    Private Sub mnuSitemapIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSitemapIndex.Click, ToolStripButtonIndex.Click
+        If Not isopenSitemapIndex Then
+            isopenSitemapIndex = True
+            Dim index As New SitemapIndex
+            AddHandler index.FormClosed, Sub() isopenSitemapIndex = False
+            showChild(index, False)
+        End If
+    End Sub
+
     Private Sub mnuComplete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuComplete.Click, ToolStripButtonComplete.Click
         If Not isopenCompleteProcess Then
             isopenCompleteProcess = True
