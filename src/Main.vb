@@ -5,6 +5,38 @@
 Public Class Main
 
     ''' <summary>
+    ''' Asks the vendor site for the newest release, and shows dlgVersion when newerRelease says
+    ''' so. A failed read is silent.
+    ''' </summary>
+    Private Sub Main_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Try
+            Dim request As Net.WebRequest = Net.WebRequest.Create("http://www.vendor-site.example/version.txt")
+            request.Timeout = 10000
+            Dim release As String
+            Using reader As New IO.StreamReader(request.GetResponse().GetResponseStream())
+                release = reader.ReadToEnd().Trim
+            End Using
+            If newerRelease(release) Then
+                Dim dlg As New dlgVersion
+                dlg.Tag = release
+                dlg.ShowDialog(Me)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' True for a release that is not the running one and that the user has not asked, through
+    ''' dlgVersion's pscversion.txt, not to be told of again.
+    ''' </summary>
+    Friend Shared Function newerRelease(ByVal release As String) As Boolean
+        If release = "" OrElse release = My.Application.Info.Version.ToString Then
+            Return False
+        End If
+        Return Not (IO.File.Exists(Application.StartupPath & "\pscversion.txt") AndAlso IO.File.ReadAllLines(Application.StartupPath & "\pscversion.txt").Contains(release))
+    End Function
+
+    ''' <summary>
     ''' Shows a window inside this one. With lockMenus the menu and toolbar stay off until the
     ''' window's FormClosing turns them back on.
     ''' </summary>
