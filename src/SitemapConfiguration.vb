@@ -196,11 +196,12 @@ Public Class SitemapConfiguration
         End If
         Dim folder As String
         If Tag Is Nothing Then
-            If workingFolder() = "" Then
+            Dim working As String = workingFolder()
+            If working = "" Then
                 MessageBox.Show(Me, "Please set the working folder in Tools > Default settings", "Check directory", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
-            folder = workingFolder() & "\" & txtTitle.Text.Trim
+            folder = working & "\" & txtTitle.Text.Trim
             If Directory.Exists(folder) Then
                 MessageBox.Show(Me, "The project " & txtTitle.Text.Trim & " exists already", "Check title", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
