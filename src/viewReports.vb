@@ -25,7 +25,7 @@ Public Class viewReports
         Try
             If (cmbKeywords.SelectedIndex > -1) Then
                 key = cmbKeywords.SelectedItem.ToString
-            Else
+            ElseIf (type = "Tag") Then
                 Exit Sub
             End If
             ' File.Open with FileMode.Create does not create folders, so the Tag folder must exist
@@ -191,6 +191,8 @@ Public Class viewReports
     End Sub
 
     Private Sub viewReports_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Load pointed this at the project's folder; the program's own files are beside the exe.
+        Globaldata.configFileLocation = Application.StartupPath
     End Sub
 
 

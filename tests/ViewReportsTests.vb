@@ -1,0 +1,60 @@
+Imports System.Reflection
+
+''' <summary>
+''' View data over a project folder that the test writes: Show, and the program's folder after
+''' the window closes.
+''' </summary>
+Public Class ViewReportsTests
+    Implements IDisposable
+
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "reports-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly ignoreFile As String = Path.Combine(Application.StartupPath, "ignoresites.xml")
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "sitemapconfig.xml"), "<?xml version=""1.0""?><root><htmlsitemap value=""False""><keywords /></htmlsitemap></root>")
+    End Sub
+
+    ''' <summary>
+    ''' A project without keywords. Its sitemap.xml is made a script that leaves a mark when it is
+    ''' run, because Process.Start runs an executable file itself instead of an opener.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowHandsTheSitemapToProcessStartWithoutKeywords()
+        Dim sitemap As String = Path.Combine(folder, "sitemap.xml")
+        Dim mark As String = Path.Combine(folder, "shown")
+        File.WriteAllText(sitemap, "#!/bin/sh" & vbLf & "touch '" & mark & "'" & vbLf)
+        Process.Start("chmod", "+x " & sitemap).WaitForExit()
+        Using reports As New viewReports
+            reports.Tag = folder
+            reports.Show()
+            Assert.False(reports.rbtnTag.Enabled)
+            reports.btnSearch.PerformClick()
+        End Using
+        Dim waited As Integer = 0
+        While Not File.Exists(mark) AndAlso waited < 50
+            Threading.Thread.Sleep(100)
+            waited += 1
+        End While
+        Assert.True(File.Exists(mark))
+    End Sub
+
+    <Fact>
+    Public Sub ClosingGivesBackTheProgramsFolder()
+        File.WriteAllText(ignoreFile, "<?xml version=""1.0""?><root><unwanted>private</unwanted></root>")
+        Using reports As New viewReports
+            reports.Tag = folder
+            reports.Show()
+            reports.Close()
+        End Using
+        Using config As New SitemapConfiguration
+            config.Show()
+            Assert.Equal(New Object() {"private"}, config.lstIgnoreLinks.Items.Cast(Of Object).ToArray())
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.Delete(ignoreFile)
+        Directory.Delete(folder, True)
+    End Sub
+End Class
