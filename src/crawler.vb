@@ -679,7 +679,7 @@ Public Class crawler
     End Function
 
     ''' <summary>
-    ''' Each project has one url entry, matched when projecttitle contains the stored startinglink.
+    ''' Each project has one url entry, matched when projecttitle equals the stored startinglink.
     ''' If the file is missing, it is created with a new root.
     ''' </summary>
     Public Sub saveStatus(ByVal processedlink As String, ByVal statusText As String, ByVal linknum As Integer)
@@ -702,7 +702,7 @@ Public Class crawler
                 Dim node As XmlNode
                 For Each node In root.ChildNodes
                     If node.HasChildNodes Then
-                        If projecttitle.IndexOf(node.Item("startinglink").InnerText) > -1 Then
+                        If projecttitle = node.Item("startinglink").InnerText Then
                             projectFound = False
                             node.Item("folderpath").InnerText = configfilelocation
                             node.Item("unprocessedlink").InnerText = processedlink
@@ -1036,8 +1036,8 @@ Public Class crawler
                     Dim node As XmlNode = Nothing
                     For Each node In root.ChildNodes
                         If node.HasChildNodes Then
-                            ' The match is the same substring rule used by saveStatus.
-                            If projecttitle.IndexOf(node.Item("startinglink").InnerText) > -1 Then
+                            ' The match is the same rule used by saveStatus.
+                            If projecttitle = node.Item("startinglink").InnerText Then
                                 root.RemoveChild(node)
 
                             End If

@@ -146,7 +146,7 @@ Public Class finishedJobs
     End Sub
 
     ''' <summary>
-    ''' A record matches when its startinglink text occurs anywhere in the row's title cell. The
+    ''' A record matches when its startinglink text equals the row's title cell. The
     ''' file is saved even if no record matched.
     ''' </summary>
     Private Sub removeRecord(ByVal rowIndex As Integer)
@@ -161,7 +161,7 @@ Public Class finishedJobs
                     For Each node As XmlNode In element.ChildNodes
                         If node.HasChildNodes Then
                             Dim found As Boolean = False
-                            If welcome.IndexOf(node("startinglink").InnerText) > -1 Then
+                            If welcome = node("startinglink").InnerText Then
                                 found = True
                                 element.RemoveChild(node)
                             End If

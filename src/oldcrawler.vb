@@ -699,7 +699,7 @@ Public Class oldcrawler
 
     ''' <summary>
     ''' statusxml.xml lives in the application folder and is shared by all projects. An entry
-    ''' belongs to this project when projecttitle contains its startinglink text; otherwise a new
+    ''' belongs to this project when projecttitle equals its startinglink text; otherwise a new
     ''' entry is appended. totallinks records linkList.Count at the moment of saving.
     ''' </summary>
     Public Sub saveStatus(ByVal processedlink As String, ByVal statusText As String, ByVal linknum As Integer)
@@ -721,7 +721,7 @@ Public Class oldcrawler
             If rootelement.HasChildNodes Then
                 For Each x As XmlNode In rootelement.ChildNodes
                     If x.HasChildNodes Then
-                        If projecttitle.IndexOf(x("startinglink").InnerText) > -1 Then
+                        If projecttitle = x("startinglink").InnerText Then
                             y = False
                             x("folderpath").InnerText = configfilelocation
                             x("unprocessedlink").InnerText = processedlink
@@ -1047,7 +1047,7 @@ Public Class oldcrawler
                     Dim urlNode As Xml.XmlNode = Nothing
                     For Each urlNode In rootElement.ChildNodes
                         If urlNode.HasChildNodes Then
-                            If projecttitle.IndexOf(urlNode("startinglink").InnerText) > -1 Then
+                            If projecttitle = urlNode("startinglink").InnerText Then
                                 rootElement.RemoveChild(urlNode)
                             End If
                         End If

@@ -747,8 +747,7 @@ Public Class resumeCrawler
 
     ''' <summary>
     ''' Keeps one url entry per project in statusxml.xml next to the executable. An entry matches
-    ''' when its startinglink text occurs anywhere in projecttitle. So a title that contains another
-    ''' project's title also matches that project's entry. Matching entries are updated in place;
+    ''' when its startinglink text equals projecttitle. Matching entries are updated in place;
     ''' otherwise a new entry is appended. linknum and linkList.Count become text through implicit
     ''' conversion.
     ''' </summary>
@@ -781,7 +780,7 @@ Public Class resumeCrawler
             If root.HasChildNodes Then
                 For Each child In root.ChildNodes
                     If child.HasChildNodes Then
-                        If projecttitle.IndexOf(child("startinglink").InnerText()) > -1 Then
+                        If projecttitle = child("startinglink").InnerText() Then
                             bool = False
                             child("folderpath").InnerText = configfilelocation
                             child("unprocessedlink").InnerText = processedlink
@@ -1120,7 +1119,7 @@ Public Class resumeCrawler
     End Sub
 
     ''' <summary>
-    ''' Uses the same containment match on startinglink as saveStatus.
+    ''' Uses the same match on startinglink as saveStatus.
     ''' </summary>
     Private Sub removeCrawlStatus()
         Try
@@ -1136,7 +1135,7 @@ Public Class resumeCrawler
                     Dim child As XmlNode = Nothing
                     For Each child In statusRoot.ChildNodes
                         If child.HasChildNodes Then
-                            If projecttitle.IndexOf(child("startinglink").InnerText()) > -1 Then
+                            If projecttitle = child("startinglink").InnerText() Then
                                 statusRoot.RemoveChild(child)
                             End If
                         End If

@@ -123,8 +123,26 @@ Public Class SitemapConfigurationTests
         crawl.Close()
     End Sub
 
+    <Fact>
+    Public Sub PausedProjectsWithOverlappingTitlesKeepTheirOwnEntries()
+        Dim zeta As crawler = startProject("Zeta", "http://127.0.0.1:1/a.html", 25)
+        zeta.Close()
+        Dim zeta2 As crawler = startProject("Zeta2", "http://127.0.0.1:1/b.html", 25)
+        zeta2.Close()
+        zeta.saveStatus("http://127.0.0.1:1/a.html", "Paused", 0)
+        zeta2.saveStatus("http://127.0.0.1:1/b.html", "Paused", 0)
+        Dim doc As New XmlDocument
+        doc.Load(Path.Combine(Application.StartupPath, "statusxml.xml"))
+        Dim entries As New List(Of String)
+        For Each entry As XmlNode In doc.DocumentElement.SelectNodes("url")
+            entries.Add(entry("startinglink").InnerText & " " & entry("folderpath").InnerText)
+        Next
+        Assert.Equal(New String() {"Zeta " & working & "\Zeta", "Zeta2 " & working & "\Zeta2"}, entries.ToArray())
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Globaldata.currentThreadCount = 0
+        File.Delete(Path.Combine(Application.StartupPath, "statusxml.xml"))
         File.Delete(folderFile)
         Directory.Delete(working, True)
     End Sub
