@@ -445,6 +445,7 @@ Public Class crawler
             If Not ishtmlsitemap Then saveProcessedLinks(startingUri.ToString)
             linkCount += 1
             linkThread.SetPageTitle = Me.PageTitle
+            linkThread.SetTotalChars = Me.totalChars
             linkThread.AddKeywordToPageTitle = Me.useKeysWithTitle
             If htmlkeywords.Trim.Length > 0 Then
                 linkThread.Keywords = htmlkeywords.Split(","c)

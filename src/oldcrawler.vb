@@ -439,6 +439,7 @@ Public Class oldcrawler
             If Not ishtmlsitemap Then saveProcessedLinks(startingUri.ToString)
             linkCount += 1
             linkThread.SetPageTitle = PageTitle
+            linkThread.SetTotalChars = totalChars
             linkThread.AddKeywordToPageTitle = useKeysWithTitle
             If htmlkeywords.Trim.Length > 0 Then
                 ' Keywords are split on commas without trimming, so spaces after commas stay part

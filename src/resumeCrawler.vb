@@ -515,6 +515,7 @@ Public Class resumeCrawler
             startingUri = New Uri(baseUri)
             linkCount = linkCount + 1
             linkThread.SetPageTitle = PageTitle
+            linkThread.SetTotalChars = totalChars
             linkThread.AddKeywordToPageTitle = useKeysWithTitle
             If htmlkeywords.Trim.Length > 0 Then
                 linkThread.Keywords = htmlkeywords.Split(CChar(","))

@@ -104,6 +104,22 @@ Public Class SitemapConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub HtmlSitemapDescriptionsTakeCharactersOfDescription()
+        Dim text As String = "Our seo page " & String.Join(" ", Enumerable.Repeat("words", 40))
+        Dim pages As New Dictionary(Of String, String) From {{"/p1.html", "<html><title>One</title><body>" & text & "</body></html>"}}
+        Using site As New TestSite(pages)
+            Dim crawl As crawler = startProject("chars", site.Root & "p1.html", 25)
+            invoke(crawl, "createSitemap")
+            invoke(crawl, "startCrawlLink")
+            Dim html As String = File.ReadAllText(working & "/chars/sitemap.html")
+            Dim description As String = System.Text.RegularExpressions.Regex.Match(html, "<td>(Our seo[^<]*)\.\.\.</td>").Groups(1).Value
+            Assert.StartsWith(description.Trim(), text)
+            Assert.InRange(description.Length, 78, 80)
+            crawl.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChangeExistingFillsTheWindowFromTheProject()
         Dim crawl As crawler = startProject("shop", "http://127.0.0.1:1/index.html", 25)
         Using config As New SitemapConfiguration
