@@ -169,14 +169,15 @@ Public Class crawler
     End Sub
 
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
-        If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         linkList.Clear()
 
         If Not (linkThread Is Nothing) Then
             linkThread.close()
             linkThread = Nothing
         End If
+        ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
+        ' Its events were let go with linkThread, so the page it was fetching isn't written.
+        If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         ' Each crawler window that closes releases one count from Globaldata.currentThreadCount.
         Globaldata.currentThreadCount -= 1
 

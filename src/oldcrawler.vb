@@ -167,13 +167,14 @@ Public Class oldcrawler
     ''' menus are re-enabled for the next process.
     ''' </summary>
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
-        If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         linkList.Clear()
         If Not linkThread Is Nothing Then
             linkThread.close()
             linkThread = Nothing
         End If
+        ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
+        ' Its events were let go with linkThread, so the page it was fetching isn't written.
+        If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         currentThreadCount -= 1
         enableMenus()
     End Sub

@@ -77,13 +77,14 @@ Public Class resumeCrawler
     ''' </summary>
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
-            ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
-            If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
             linkList.Clear()
             If Not linkThread Is Nothing Then
                 linkThread.close()
                 linkThread = Nothing
             End If
+            ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
+            ' Its events were let go with linkThread, so the page it was fetching isn't written.
+            If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
             CType(Globaldata.frm, unfinishedJobs).updateProcList(projecttitle)
             If isAbortDone Then
                 CType(Globaldata.frm, unfinishedJobs).updateGrid(projecttitle)
@@ -186,7 +187,8 @@ Public Class resumeCrawler
     ''' Rebuilds the work list for a resume. The links already in sitemap.xml come first, and
     ''' currentLink is set to their count, so everything before currentLink counts as processed. The
     ''' lines of unprocessed.txt follow and are crawled next. Example: 40 saved entries and 12 saved
-    ''' lines give 52 links, with currentLink = 40.
+    ''' lines give 52 links, with currentLink = 40. Without the HTML sitemap, sitemap.xml already
+    ''' ends with those lines, as links are written when found, so they only move currentLink back.
     ''' </summary>
     Private Sub loadCrawlList()
         Try
@@ -216,7 +218,7 @@ Public Class resumeCrawler
                 strLines = reader.ReadToEnd().Split(ControlChars.Cr, ControlChars.Lf)
                 For Each strline In strLines
                     If Not strline Is Nothing AndAlso strline <> String.Empty Then
-                        linkList.Add(New Uri(strline, UriKind.RelativeOrAbsolute))
+                        If ishtmlsitemap Then linkList.Add(New Uri(strline, UriKind.RelativeOrAbsolute)) Else currentLink -= 1
                     End If
                 Next
             End If
@@ -595,15 +597,16 @@ Public Class resumeCrawler
     End Sub
 
     ''' <summary>
-    ''' Runs once per fetched page. linkList(currentLink) is that page, so it is recorded here
-    ''' before processDone moves currentLink. With nofollow set, a page that forbids following sets
+    ''' Runs once per fetched page. linkList(currentLink) is that page, so with the HTML sitemap on
+    ''' it is recorded here before processDone moves currentLink; without it, links are recorded
+    ''' when found, in storeLinkToArrayList. With nofollow set, a page that forbids following sets
     ''' flagThreadAborted, and processDone does not advance after that.
     ''' </summary>
     Private Sub linkThread_linkExtracted(ByVal objurl As urlClass) Handles linkThread.linkExtracted
         Try
 
-            saveProcessedLinks(linkList(currentLink).ToString())
             If ishtmlsitemap Then
+                saveProcessedLinks(linkList(currentLink).ToString())
                 saveHtmlSitemap(objurl.Url, objurl.Title, objurl.Description)
                 saveKeyTagDetails(objurl)
             End If
@@ -622,7 +625,8 @@ Public Class resumeCrawler
 
     ''' <summary>
     ''' Moves past the page just crawled, then skips every following link that check rejects.
-    ''' Skipped links are still written to sitemap.xml but are never fetched. The first link that
+    ''' Skipped links are still written to sitemap.xml with the HTML sitemap on (without it they were
+    ''' written when found) but are never fetched. The first link that
     ''' passes is handed to the crawler, which later raises processDone again. When the list runs
     ''' out, or checkLink_Count says Max. links is reached, no new Uri is set and the chain ends.
     ''' </summary>
@@ -634,7 +638,7 @@ Public Class resumeCrawler
             Do While linkList.Count > currentLink
                 If check(CType(linkList(currentLink), Uri)) = False Then Exit Do
 
-                saveProcessedLinks(linkList(currentLink).ToString())
+                If ishtmlsitemap Then saveProcessedLinks(linkList(currentLink).ToString())
                 currentLink = currentLink + 1
             Loop
 
@@ -667,7 +671,7 @@ Public Class resumeCrawler
                     currentUri = New Uri(startingUri, uriLink.ToString)
                     If chkUnwantedUri(currentUri.ToString()) = False AndAlso linkList.Contains(currentUri) = False Then
                         linkList.Add(currentUri)
-
+                        If Not ishtmlsitemap Then saveProcessedLinks(currentUri.ToString())
                     End If
                 Next
             End If

@@ -4,7 +4,7 @@ Imports System.Reflection
 ''' New sitemap: the settings window writes sitemapconfig.xml and opens a crawler with the same
 ''' settings. The working folder is set in workingfolder.xml where the program keeps it.
 ''' </summary>
-Public Class SitemapConfigurationTests
+Partial Public Class SitemapConfigurationTests
     Implements IDisposable
 
     Private ReadOnly folderFile As String = Path.Combine(Application.StartupPath, "workingfolder.xml")
@@ -26,7 +26,7 @@ Public Class SitemapConfigurationTests
     ''' <summary>
     ''' Fills the window as a user would and presses Start. Returns the crawler window it opens.
     ''' </summary>
-    Friend Shared Function startProject(ByVal title As String, ByVal url As String, ByVal maxlinks As Integer) As crawler
+    Friend Shared Function startProject(ByVal title As String, ByVal url As String, ByVal maxlinks As Integer, Optional ByVal htmlSitemap As Boolean = True) As crawler
         Using config As New SitemapConfiguration
             config.Show()
             config.txtTitle.Text = title
@@ -42,7 +42,7 @@ Public Class SitemapConfigurationTests
             config.udPriority.Value = 0.8D
             config.lstIgnoreLinks.Items.Add("private")
             config.txtIgnoreExt.Text = ".pdf"
-            config.chkHtmlSitemap.Checked = True
+            config.chkHtmlSitemap.Checked = htmlSitemap
             config.txtKeywords.Text = "seo,web"
             config.udChars.Value = 80
             config.cmbPageTitle.SelectedItem = "Heading tag's text"

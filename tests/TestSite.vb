@@ -11,6 +11,10 @@ Public Class TestSite
     Private ReadOnly listener As New HttpListener
     Private ReadOnly pages As Dictionary(Of String, String)
     Public ReadOnly Root As String
+    ''' <summary>A request for this path waits for Release, after setting Requested.</summary>
+    Public Held As String
+    Public ReadOnly Requested As New ManualResetEvent(False)
+    Public ReadOnly Release As New ManualResetEvent(False)
 
     Public Sub New(ByVal pages As Dictionary(Of String, String))
         Me.pages = pages
@@ -30,6 +34,10 @@ Public Class TestSite
         While listener.IsListening
             Try
                 Dim context As HttpListenerContext = listener.GetContext()
+                If context.Request.Url.AbsolutePath = Held Then
+                    Requested.Set()
+                    Release.WaitOne()
+                End If
                 Dim page As String = Nothing
                 Dim body As Byte() = New Byte() {}
                 If pages.TryGetValue(context.Request.Url.AbsolutePath, page) Then
@@ -46,6 +54,7 @@ Public Class TestSite
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Release.Set()
         listener.Close()
     End Sub
 End Class
