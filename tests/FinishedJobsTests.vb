@@ -1,3 +1,4 @@
+Imports System.Net
 Imports System.Reflection
 
 ''' <summary>
@@ -37,7 +38,41 @@ Public Class FinishedJobsTests
         Assert.False(Directory.Exists(Path.Combine(working, "twosite2")))
     End Sub
 
+    ''' <summary>
+    ''' Google is reached through a proxy that the test serves on 127.0.0.1; it refuses the ping.
+    ''' </summary>
+    <Fact>
+    Public Sub PingSendsTheSitemapAddressAndLogsARefusal()
+        File.WriteAllText(jobsFile, "<?xml version=""1.0""?><root>" & record("twosite") & "</root>")
+        Dim proxy As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        proxy.Start()
+        Dim requestLine As String = Nothing
+        Dim answer As New Threading.Thread(Sub()
+                                               Using client As Sockets.TcpClient = proxy.AcceptTcpClient()
+                                                   Dim stream As Sockets.NetworkStream = client.GetStream()
+                                                   requestLine = New StreamReader(stream).ReadLine()
+                                                   Dim reply As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 404 Not Found" & vbCrLf & "Content-Length: 0" & vbCrLf & vbCrLf)
+                                                   stream.Write(reply, 0, reply.Length)
+                                               End Using
+                                           End Sub)
+        answer.Start()
+        Dim direct As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(proxy.LocalEndpoint, IPEndPoint).Port)
+        Try
+            Using jobs As New finishedJobs
+                jobs.Show()
+                click(jobs, 6, 0)
+            End Using
+        Finally
+            WebRequest.DefaultWebProxy = direct
+            proxy.Stop()
+        End Try
+        Assert.Equal("GET http://www.google.com/webmasters/sitemaps/ping?sitemap=http://127.0.0.1:1/twosite/sitemap.xml HTTP/1.1", requestLine)
+        Assert.Contains("Exception in ping", File.ReadAllText(Path.Combine(Application.StartupPath, "Log", "errorLog.txt")))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(Path.Combine(Application.StartupPath, "Log")) Then Directory.Delete(Path.Combine(Application.StartupPath, "Log"), True)
         File.Delete(jobsFile)
         Directory.Delete(working, True)
     End Sub

@@ -53,6 +53,22 @@ Public Class ViewReportsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TagReportListsTheKeywordsPages()
+        File.WriteAllText(Path.Combine(folder, "keytag.xml"), "<?xml version=""1.0""?><root><keyword key=""web"" /><keyword key=""seo""><keytag>" &
+            "<loc>http://127.0.0.1/a.html</loc><title>1</title><bold>2</bold><italic>0</italic><H1>1</H1><H2>0</H2><H3>0</H3><H4>0</H4>" &
+            "<H5>0</H5><H6>0</H6><other>5</other><pagesize>300</pagesize></keytag></keyword></root>")
+        Directory.CreateDirectory(Path.Combine(folder, "Tag"))
+        Using reports As New viewReports
+            reports.Tag = folder
+            reports.Show()
+            GetType(viewReports).GetField("key", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(reports, "seo")
+            GetType(viewReports).GetMethod("createTagPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(reports, Nothing)
+        End Using
+        Dim page As String = File.ReadAllText(Path.Combine(folder, "Tag", "seo.html"))
+        Assert.Contains("<tr><td>http://127.0.0.1/a.html</td><td>1</td><td>2</td><td>0</td><td>1</td><td>0</td><td>0</td><td>0</td><td>0</td><td>0</td><td>5</td><td>300</td></tr>", page)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(ignoreFile)
         Directory.Delete(folder, True)
