@@ -27,7 +27,7 @@ Public Class ExportTests
         window.txtdestination.Text = destination
         window.Close()
         Try
-            GetType(ExportForm).GetMethod(format, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(window, Nothing)
+            SitemapConfigurationTests.invoke(window, format)
         Catch ex As TargetInvocationException
         End Try
     End Sub

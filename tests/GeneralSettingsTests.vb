@@ -32,7 +32,7 @@ Public Class GeneralSettingsTests
         ' there, after writing.
         window.Close()
         Try
-            GetType(generalSettings).GetMethod("btnSave_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(window, New Object() {Nothing, EventArgs.Empty})
+            SitemapConfigurationTests.invoke(window, "btnSave_Click", Nothing, EventArgs.Empty)
         Catch ex As TargetInvocationException
         End Try
         Using again As New generalSettings

@@ -11,10 +11,6 @@ Partial Public Class SitemapConfigurationTests
         Return doc.GetElementsByTagName("loc").Cast(Of XmlNode).Select(Function(loc) loc.InnerText).ToArray()
     End Function
 
-    Private Sub click(ByVal target As Object, ByVal handler As String)
-        target.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {Nothing, EventArgs.Empty})
-    End Sub
-
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
@@ -34,10 +30,10 @@ Partial Public Class SitemapConfigurationTests
 
             site.Held = "/p3.html"
             Dim crawl As crawler = startProject("paused", site.Root & "p1.html", 5, htmlSitemap)
-            click(crawl, "btnStart_Click")
+            invoke(crawl, "btnStart_Click", Nothing, EventArgs.Empty)
             Dim worker As Thread = crawl.th
             Assert.True(site.Requested.WaitOne(20000))
-            click(crawl, "btnPause_Click")
+            invoke(crawl, "btnPause_Click", Nothing, EventArgs.Empty)
             ' The page in progress comes in, and the crawl stops there, suspended.
             site.Release.Set()
             Dim waited As Integer = 0
@@ -47,7 +43,7 @@ Partial Public Class SitemapConfigurationTests
             End While
             Dim paused As String = File.ReadAllText(working & "/paused/sitemap.xml")
             ' Exit, which asks the window to close.
-            crawl.GetType().GetMethod("crawler_FormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(crawl, New Object() {Nothing, New FormClosingEventArgs(CloseReason.UserClosing, False)})
+            invoke(crawl, "crawler_FormClosing", Nothing, New FormClosingEventArgs(CloseReason.UserClosing, False))
             crawl.Close()
             Assert.True(worker.Join(20000))
             Assert.Equal(paused, File.ReadAllText(working & "/paused/sitemap.xml"))

@@ -19,8 +19,8 @@ Partial Public Class SitemapConfigurationTests
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
 
-    Friend Shared Sub invoke(ByVal target As Object, ByVal name As String)
-        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, Nothing)
+    Friend Shared Sub invoke(ByVal target As Object, ByVal name As String, ByVal ParamArray args As Object())
+        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Sub
 
     ''' <summary>

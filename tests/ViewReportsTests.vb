@@ -63,7 +63,7 @@ Public Class ViewReportsTests
             reports.Tag = folder
             reports.Show()
             GetType(viewReports).GetField("key", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(reports, "seo")
-            GetType(viewReports).GetMethod("createTagPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(reports, Nothing)
+            SitemapConfigurationTests.invoke(reports, "createTagPage")
         End Using
         Dim page As String = File.ReadAllText(Path.Combine(folder, "Tag", "seo.html"))
         Assert.Contains("<tr><td>http://127.0.0.1/a.html</td><td>1</td><td>2</td><td>0</td><td>1</td><td>0</td><td>0</td><td>0</td><td>0</td><td>0</td><td>5</td><td>300</td></tr>", page)
