@@ -30,6 +30,7 @@ Public Class ViewReportsTests
             reports.Show()
             Assert.False(reports.rbtnTag.Enabled)
             reports.btnSearch.PerformClick()
+            reports.Close()
         End Using
         Dim waited As Integer = 0
         While Not File.Exists(mark) AndAlso waited < 50
@@ -64,6 +65,7 @@ Public Class ViewReportsTests
             reports.Show()
             GetType(viewReports).GetField("key", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(reports, "seo")
             SitemapConfigurationTests.invoke(reports, "createTagPage")
+            reports.Close()
         End Using
         Dim page As String = File.ReadAllText(Path.Combine(folder, "Tag", "seo.html"))
         Assert.Contains("<tr><td>http://127.0.0.1/a.html</td><td>1</td><td>2</td><td>0</td><td>1</td><td>0</td><td>0</td><td>0</td><td>0</td><td>0</td><td>5</td><td>300</td></tr>", page)
