@@ -328,11 +328,11 @@ Public Class crawlLink
                 ' instance stay in the list.
                 objurlclass.linkLocal = linkLocal
 
-                ' Runs after the meta pass, so Title and Description from meta tags are
-                ' overwritten here.
+                ' Runs after the meta pass, so Title is set here, and Description too unless
+                ' useMetaTags keeps the meta description.
                 If createHtml Then
                     objurlclass.Title = setTitle(objurlclass, source)
-                    objurlclass.Description = getDescription(source)
+                    If Not useMeta Then objurlclass.Description = getDescription(source)
                     If addKeywordToTitle Then
                         objurlclass.Title = addToTitle(objurlclass.Title, StripHtml(source))
                     End If

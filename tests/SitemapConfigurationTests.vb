@@ -26,7 +26,7 @@ Partial Public Class SitemapConfigurationTests
     ''' <summary>
     ''' Fills the window as a user would and presses Start. Returns the crawler window it opens.
     ''' </summary>
-    Friend Shared Function startProject(ByVal title As String, ByVal url As String, ByVal maxlinks As Integer, Optional ByVal htmlSitemap As Boolean = True) As crawler
+    Friend Shared Function startProject(ByVal title As String, ByVal url As String, ByVal maxlinks As Integer, Optional ByVal htmlSitemap As Boolean = True, Optional ByVal useMeta As Boolean = False) As crawler
         Using config As New SitemapConfiguration
             config.Show()
             config.txtTitle.Text = title
@@ -46,6 +46,7 @@ Partial Public Class SitemapConfigurationTests
             config.txtKeywords.Text = "seo,web"
             config.udChars.Value = 80
             config.cmbPageTitle.SelectedItem = "Heading tag's text"
+            config.chkUseMeta.Checked = useMeta
             config.chkUpload.Checked = True
             config.txtHost.Text = "ftp://127.0.0.1:2121"
             config.txtUser.Text = "user"
@@ -115,6 +116,19 @@ Partial Public Class SitemapConfigurationTests
             Dim description As String = System.Text.RegularExpressions.Regex.Match(html, "<td>(Our seo[^<]*)\.\.\.</td>").Groups(1).Value
             Assert.StartsWith(description.Trim(), text)
             Assert.InRange(description.Length, 78, 80)
+            crawl.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HtmlSitemapKeepsTheMetaDescriptionWithUseMetaTags()
+        Dim meta As String = "All about our pages " & String.Join(" ", Enumerable.Repeat("words", 30))
+        Dim pages As New Dictionary(Of String, String) From {{"/p1.html", "<html><head><title>One</title><meta name=""description"" content=""" & meta & """></head><body>Our seo page</body></html>"}}
+        Using site As New TestSite(pages)
+            Dim crawl As crawler = startProject("meta", site.Root & "p1.html", 25, True, True)
+            invoke(crawl, "createSitemap")
+            invoke(crawl, "startCrawlLink")
+            Assert.Contains("<tr><td>" & meta & "</td></tr>", File.ReadAllText(working & "/meta/sitemap.html"))
             crawl.Close()
         End Using
     End Sub
