@@ -112,17 +112,18 @@ Public Class Form1
     End Function
 
     ''' <summary>
-    ''' Each hit recurses from the next character, so overlapping hits count. "aaa" with keyword
-    ''' "aa" gives 2. The recursion depth grows by one for every occurrence.
+    ''' Each hit searches again from the next character, so overlapping hits count. "aaa" with
+    ''' keyword "aa" gives 2.
     ''' </summary>
     Private Sub check(ByVal i As Integer, ByVal keyword As String, ByVal source As String)
         Try
-            i = source.ToLower.IndexOf(keyword.ToLower, i)
-            If i > -1 Then
+            source = source.ToLower
+            i = source.IndexOf(keyword.ToLower, i)
+            While i > -1
 
                 o += 1
-                check(i + 1, keyword, source)
-            End If
+                i = source.IndexOf(keyword.ToLower, i + 1)
+            End While
         Catch ex As Exception
             Console.Write(ex.Message & ex.StackTrace)
         End Try
@@ -154,7 +155,7 @@ Public Class Form1
     ''' unchanged.
     ''' </summary>
     Private Function checkkeys(ByVal keywords As String) As String
-        If keywords.EndsWith(",") Then keywords = keywords.Substring(0, keywords.Trim.Length - 1)
+        If keywords.EndsWith(",") Then keywords = keywords.Substring(0, keywords.Length - 1)
         Dim keylist As New ArrayList
         Dim validkeys As String = ""
         Dim s() As String

@@ -131,6 +131,11 @@ Public Class crawlLink
 
             'Declare variables
             Dim pass As Boolean = False
+            ' Nothing of an earlier call's response carries over to this address.
+            All = String.Empty
+            MimeType = String.Empty
+            Encoding = String.Empty
+            webresponse = Nothing
 
             'Set up webrequest 
             req = DirectCast(System.Net.WebRequest.Create(requestUri), HttpWebRequest)
@@ -147,7 +152,7 @@ Public Class crawlLink
                 webresponse = DirectCast(req.GetResponse(), HttpWebResponse)
             Catch ex As WebException
                 ' Any WebException is logged here, including timeouts and DNS failures, and the
-                ' download then carries on with webresponse as it stands.
+                ' download then returns an empty result.
                 log.write(requestUri & " remote url not found, 404   " & ex.Message, logFileLocation)
             End Try
 
@@ -159,8 +164,7 @@ Public Class crawlLink
                 ' charset=utf-8".
                 Dim [ctype] As String() = m_contentType.Split(";"c)
 
-                ' MimeType and Encoding are fields that are only filled while empty, so the first
-                ' response read by this instance fixes them for later calls.
+                ' MimeType and Encoding were emptied above, so they come from this response.
                 If MimeType = String.Empty And [ctype].Length >= 1 Then
                     MimeType = [ctype](0)
                 End If
@@ -169,7 +173,7 @@ Public Class crawlLink
                     Dim I As Int32 = [ctype](1).IndexOf("charset")
                     ' The 8 skips "charset=". For " charset=utf-8" the index is 1, so the
                     ' substring starts at 9 with length 14 - 1 - 8 = 5, giving "utf-8".
-                    If I > 0 Then Encoding = [ctype](1).Substring(I + 8, [ctype](1).Length - I - 8)
+                    If I > -1 Then Encoding = [ctype](1).Substring(I + 8, [ctype](1).Length - I - 8)
                 End If
 
                 ' Style sheets are never read into the result.
@@ -219,6 +223,7 @@ Public Class crawlLink
     Private Function parse(ByVal currenturi As String) As urlClass
         Dim objurlclass As New urlClass
         Try
+            linkLocal = New ArrayList
             source = Download(currenturi)
 
             If source <> String.Empty Then
@@ -278,10 +283,8 @@ Public Class crawlLink
                         submatchcollection = RegularExpressions.Regex.Matches(match.Value.ToString(), "(?<name>href)\s*=\s*(""(?<value>[^""]*)""|'(?<value>[^']*)'|(?<value>[^""'<> \s]+)\s*)+", RegexOptions.IgnoreCase Or RegexOptions.ExplicitCapture)
                         For Each submatch As System.Text.RegularExpressions.Match In submatchcollection
                             If "href" = submatch.Groups(1).ToString().ToLower() Then
-                                ' The link is lowercased and keeps a trailing CR LF, which the
-                                ' duplicate check below compares as part of the text.
-                                link = submatch.Groups(2).ToString() + vbCrLf
-                                link = link.ToLower()
+                                ' The link keeps its case, as a path or query may differ by case.
+                                link = submatch.Groups(2).ToString()
                                 Exit For
                             End If
                         Next
@@ -299,9 +302,9 @@ Public Class crawlLink
                             End If
                         End If
 
-                        If Not link.IndexOf("javascript:") > -1 And Not link.IndexOf("mailto:") > -1 And Not link.StartsWith("#") And Not link = String.Empty Then
+                        If Not link.ToLower.IndexOf("javascript:") > -1 And Not link.ToLower.IndexOf("mailto:") > -1 And Not link.StartsWith("#") And Not link = String.Empty Then
                             If link.IndexOf(";") > -1 Then
-                                link = link.Substring(0, link.IndexOf(";") - 1)
+                                link = link.Substring(0, link.IndexOf(";"))
                             End If
 
                             ' Every accepted link ends up in linkLocal, deduplicated by exact
@@ -324,8 +327,7 @@ Public Class crawlLink
 
                 End If
 
-                ' linkLocal is an instance field, so links from pages parsed earlier on this
-                ' instance stay in the list.
+                ' linkLocal was started afresh above, so it holds this page's links only.
                 objurlclass.linkLocal = linkLocal
 
                 ' Runs after the meta pass, so Title is set here, and Description too unless
@@ -333,7 +335,7 @@ Public Class crawlLink
                 If createHtml Then
                     objurlclass.Title = setTitle(objurlclass, source)
                     If Not useMeta Then objurlclass.Description = getDescription(source)
-                    If addKeywordToTitle Then
+                    If addKeywordToTitle AndAlso keyword IsNot Nothing Then
                         objurlclass.Title = addToTitle(objurlclass.Title, StripHtml(source))
                     End If
                 End If
@@ -566,11 +568,12 @@ Public Class crawlLink
         Try
             ' The next search starts one character after the last hit, so matches may overlap:
             ' "aa" is counted twice in "aaa".
-            i = source.ToLower.IndexOf(keyword.ToLower, i)
-            If i > -1 Then
+            source = source.ToLower
+            i = source.IndexOf(keyword.ToLower, i)
+            While i > -1
                 other = other + 1
-                check(i + 1, keyword, source)
-            End If
+                i = source.IndexOf(keyword.ToLower, i + 1)
+            End While
         Catch ex As Exception
 
         End Try

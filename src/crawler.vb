@@ -406,7 +406,7 @@ Public Class crawler
     Private Sub fillGrid()
         Try
             If currentLink > 0 Then
-                If dgridResult.Rows.Count < (currentLink - 1) Then
+                If dgridResult.Rows.Count < currentLink Then
                     Dim i As Int32 = 0
                     ' For example, with 1 row in the grid and currentLink 5, this adds rows for
                     ' linkList(1) to linkList(4).
@@ -477,13 +477,13 @@ Public Class crawler
                 Dim mc As MatchCollection
                 ' With ExplicitCapture only the named groups are captured, so Groups(2) is the "i"
                 ' group, the text after the colon. Only the first User-agent line is examined. It
-                ' applies when it contains "*" anywhere, or equals exactly the user agent that
-                ' sendping sends.
+                ' applies when it contains "*" anywhere, or equals, once trimmed, the user agent
+                ' that sendping sends.
                 mc = Regex.Matches(strrobot, "(?<k>User-agent\s*:)(?<i>.*)", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.ExplicitCapture)
                 If mc.Count > 0 Then
                     If (mc(0).Groups(2).Value.IndexOf("*") > -1) Then
                         blnrobot = True
-                    ElseIf (mc(0).Groups(2).Value = "Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)") Then
+                    ElseIf (mc(0).Groups(2).Value.Trim = "Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)") Then
                         blnrobot = True
                     End If
                 End If
@@ -495,9 +495,9 @@ Public Class crawler
                     If mc.Count > 0 Then
                         Dim i As Int32 = 0
                         For i = 0 To mc.Count - 1
-                            If mc(i).Groups(2).Value <> "" Then
+                            If mc(i).Groups(2).Value.Trim <> "" Then
                                 Dim disallowedUri As Uri = New Uri(startingUri, mc(i).Groups(2).Value)
-                                hstblUnwantedLink.Add(disallowedUri.ToString, disallowedUri.ToString)
+                                hstblUnwantedLink(disallowedUri.ToString) = disallowedUri.ToString
                             End If
                         Next
                     End If
@@ -647,12 +647,12 @@ Public Class crawler
 
     Private Function entityEscape(ByVal strUrl As String) As String
         Dim strTemp As String = strUrl
-        strTemp = strTemp.Replace("&", "&amp")
-        strTemp = strTemp.Replace("<", "&lt")
-        strTemp = strTemp.Replace(">", "&gt")
+        strTemp = strTemp.Replace("&", "&amp;")
+        strTemp = strTemp.Replace("<", "&lt;")
+        strTemp = strTemp.Replace(">", "&gt;")
 
-        strTemp = strTemp.Replace("""", "&quot")
-        strTemp = strTemp.Replace("'", "&apos")
+        strTemp = strTemp.Replace("""", "&quot;")
+        strTemp = strTemp.Replace("'", "&apos;")
         strTemp = System.Uri.EscapeUriString(strTemp)
         Return strTemp
     End Function
@@ -813,7 +813,7 @@ Public Class crawler
             Dim lastmod As XmlNode = xml.CreateNode(XmlNodeType.Element, "lastmod", "lastmod", "")
             Dim changefreq As XmlNode = xml.CreateNode(XmlNodeType.Element, "changefreq", "changefreq", "")
             Dim priority As XmlNode = xml.CreateNode(XmlNodeType.Element, "priority", "priority", "")
-            loc.InnerText = entityEscape(link)
+            loc.InnerXml = entityEscape(link)
 
             lastmod.InnerText = Me.modDate
             changefreq.InnerText = Me.freq
@@ -1242,7 +1242,7 @@ Public Class crawler
     Private Sub sendping()
         Try
             Dim sitemapuri As New Uri(startingUri, "sitemap.xml")
-            Dim strsitemapurl As String = Uri.EscapeUriString(sitemapuri.ToString)
+            Dim strsitemapurl As String = Uri.EscapeDataString(sitemapuri.ToString)
 
             Dim response As Net.HttpWebResponse = Nothing
 
@@ -1259,6 +1259,7 @@ Public Class crawler
 
             Try
                 response = request.GetResponse()
+                response.Close()
                 Return
             Catch ex As WebException
                 log.write("Exception in ping " + ex.Message, configfilelocation)

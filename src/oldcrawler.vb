@@ -398,7 +398,7 @@ Public Class oldcrawler
     Private Sub fillGrid()
         Try
             If currentLink > 0 Then
-                If dgridResult.Rows.Count < (currentLink - 1) Then
+                If dgridResult.Rows.Count < currentLink Then
 
                     Dim rowIndex As Integer = 0
                     Dim dataGridRowObj As System.Windows.Forms.DataGridViewRow
@@ -477,14 +477,14 @@ Public Class oldcrawler
                 Dim isForThis As Boolean = False
                 ' With ExplicitCapture, only the named groups k and i are numbered, as 1 and 2, so
                 ' Groups(2) holds the text after the colon. Only the first User-agent line decides
-                ' whether the rules apply: it must contain "*" or equal the agent string sendping
-                ' sends.
+                ' whether the rules apply: it must contain "*" or equal, once trimmed, the agent
+                ' string sendping sends.
                 m = Regex.Matches(robotContent, "(?<k>User-agent\s*:)(?<i>.*)", RegexOptions.Multiline Or _
                                   RegexOptions.IgnoreCase Or RegexOptions.ExplicitCapture)
                 If m.Count > 0 Then
                     If m(0).Groups(2).Value.IndexOf("*") > -1 Then
                         isForThis = True
-                    ElseIf m(0).Groups(2).Value = "Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)" Then
+                    ElseIf m(0).Groups(2).Value.Trim = "Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)" Then
                         isForThis = True
                     End If
                 End If
@@ -497,10 +497,10 @@ Public Class oldcrawler
                     If m.Count > 0 Then
 
                         For i = 0 To m.Count - 1
-                            If m(i).Groups(2).Value <> "" Then
+                            If m(i).Groups(2).Value.Trim <> "" Then
 
                                 Dim LinkforDisallowed As New Uri(startingUri, m(i).Groups(2).Value)
-                                hstblUnwantedLink.Add(LinkforDisallowed.ToString, LinkforDisallowed.ToString)
+                                hstblUnwantedLink(LinkforDisallowed.ToString) = LinkforDisallowed.ToString
                             End If
 
                         Next
@@ -657,11 +657,11 @@ Public Class oldcrawler
     End Function
 
     Private Function entityEscape(ByVal strUrl As String) As String
-        strUrl = strUrl.Replace("&", "&amp")
-        strUrl = strUrl.Replace("<", "&lt")
-        strUrl = strUrl.Replace(">", "&gt")
-        strUrl = strUrl.Replace("""", "&quot")
-        strUrl = strUrl.Replace("'", "&apos")
+        strUrl = strUrl.Replace("&", "&amp;")
+        strUrl = strUrl.Replace("<", "&lt;")
+        strUrl = strUrl.Replace(">", "&gt;")
+        strUrl = strUrl.Replace("""", "&quot;")
+        strUrl = strUrl.Replace("'", "&apos;")
         strUrl = Uri.EscapeUriString(strUrl)
         Return strUrl
     End Function
@@ -838,7 +838,7 @@ Public Class oldcrawler
             Dim lastmodElement As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "lastmod", "lastmod", "")
             Dim changefreqElement As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "changefreq", "changefreq", "")
             Dim priorityElement As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "priority", "priority", "")
-            locElement.InnerText = entityEscape(link)
+            locElement.InnerXml = entityEscape(link)
             lastmodElement.InnerText = modDate
             changefreqElement.InnerText = freq
             priorityElement.InnerText = linkPriority
@@ -1282,7 +1282,7 @@ Public Class oldcrawler
     Private Sub sendping()
         Try
             Dim sitemapUri As Uri = New Uri(startingUri, "sitemap.xml")
-            Dim ForPing As String = Uri.EscapeUriString(sitemapUri.ToString)
+            Dim ForPing As String = Uri.EscapeDataString(sitemapUri.ToString)
             Dim myRequest As HttpWebRequest
             Dim myResponse As HttpWebResponse = Nothing
             myRequest = WebRequest.Create("http://www.google.com/webmasters/sitemaps/ping?sitemap=" & ForPing)
@@ -1296,6 +1296,7 @@ Public Class oldcrawler
 
             Try
                 myResponse = myRequest.GetResponse
+                myResponse.Close()
             Catch ex As WebException
                 log.write("Exception in ping " & ex.Message, configfilelocation)
             End Try

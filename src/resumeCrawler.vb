@@ -133,9 +133,8 @@ Public Class resumeCrawler
                     If xmlNode("IgnoreWordsInLinks").InnerText.Trim().Length > 0 Then
                         For Each strdomain As String In xmlNode("IgnoreWordsInLinks").InnerText.Split(CChar(","))
                             If strdomain.Trim.Length > 0 Then
-                                ' Hashtable.Add throws on a duplicate key, so every word in the
-                                ' list must be unique.
-                                hstblUnwantedLink.Add(strdomain.Trim, strdomain.Trim)
+                                ' The indexer keeps a repeated word once, where Add would throw.
+                                hstblUnwantedLink(strdomain.Trim) = strdomain.Trim
                             End If
                         Next
                     End If
@@ -144,7 +143,7 @@ Public Class resumeCrawler
                     If xmlNode("IgnoreLinkshavingExt").InnerText.Trim().Length > 0 Then
                         For Each strdomain As String In xmlNode("IgnoreLinkshavingExt").InnerText.Split(CChar(","))
                             If strdomain.Trim.Length > 0 Then
-                                hstblUnwantedLinkExt.Add(strdomain.Trim, strdomain.Trim)
+                                hstblUnwantedLinkExt(strdomain.Trim) = strdomain.Trim
                             End If
                         Next
                     End If
@@ -216,6 +215,7 @@ Public Class resumeCrawler
             If System.IO.File.Exists(configfilelocation & "\unprocessed.txt") Then
                 reader = New StreamReader(System.IO.File.OpenRead(configfilelocation & "\unprocessed.txt"))
                 strLines = reader.ReadToEnd().Split(ControlChars.Cr, ControlChars.Lf)
+                reader.Close()
                 For Each strline In strLines
                     If Not strline Is Nothing AndAlso strline <> String.Empty Then
                         If ishtmlsitemap Then linkList.Add(New Uri(strline, UriKind.RelativeOrAbsolute)) Else currentLink -= 1
@@ -415,7 +415,8 @@ Public Class resumeCrawler
             reader.Dispose()
             strContent = strContent.Replace("<?xml version=""1.0"" encoding=""UTF-8""?>", "<?xml version=""1.0""?>")
             strContent = strContent.Replace("<urlset xmlns=""http://www.google.com/schemas/sitemap/0.84"" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xsi:schemaLocation=""http://www.google.com/schemas/sitemap/0.84 http://www.google.com/schemas/sitemap/0.84/sitemap.xsd"">", "<urlset>")
-            Dim wr As StreamWriter = New StreamWriter(System.IO.File.OpenWrite(configfilelocation & "\sitemap.xml"))
+            ' The text is shorter now, so the file is truncated before it is written.
+            Dim wr As StreamWriter = New StreamWriter(System.IO.File.Create(configfilelocation & "\sitemap.xml"))
             wr.Write(strContent)
             wr.Close()
             wr.Dispose()
@@ -550,9 +551,9 @@ Public Class resumeCrawler
     End Sub
 
     ''' <summary>
-    ''' Only the first User-agent line decides. It must contain * or equal exactly the agent string
-    ''' that sendping sends. When it does, every Disallow line in the file is applied, not only that
-    ''' group's. Each path is resolved against startingUri and stored as an absolute link in
+    ''' Only the first User-agent line decides. It must contain * or equal, once trimmed, the agent
+    ''' string that sendping sends. When it does, every Disallow line in the file is applied, not
+    ''' only that group's. Each path is resolved against startingUri and stored as an absolute link in
     ''' hstblUnwantedLink. The indexer assignment overwrites duplicates, where Add would throw.
     ''' </summary>
     Private Sub getRobot()
@@ -568,7 +569,7 @@ Public Class resumeCrawler
                 If Matches.Count > 0 Then
                     If Matches.Item(0).Groups.Item(2).Value.IndexOf("*") > -1 Then
                         StartCompile = True
-                    ElseIf Matches.Item(0).Groups.Item(2).Value = "Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)" Then
+                    ElseIf Matches.Item(0).Groups.Item(2).Value.Trim = "Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)" Then
                         StartCompile = True
                     End If
                 End If
@@ -577,7 +578,7 @@ Public Class resumeCrawler
                     Matches = Regex.Matches(robotContent, "(?<k>Disallow\s*:)(?<i>.*)", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.ExplicitCapture)
                     If Matches.Count > 0 Then
                         For intCnt As Integer = 0 To Matches.Count - 1
-                            If Matches.Item(intCnt).Groups.Item(2).Value <> "" Then
+                            If Matches.Item(intCnt).Groups.Item(2).Value.Trim <> "" Then
                                 Dim stringUri As Uri = New Uri(startingUri, Matches.Item(intCnt).Groups.Item(2).Value)
                                 hstblUnwantedLink(stringUri.ToString()) = stringUri.ToString()
                             End If
@@ -708,11 +709,11 @@ Public Class resumeCrawler
     End Function
 
     Private Function entityEscape(ByVal strUrl As String) As String
-        strUrl = strUrl.Replace("&", "&amp")
-        strUrl = strUrl.Replace("<", "&lt")
-        strUrl = strUrl.Replace(">", "&gt")
-        strUrl = strUrl.Replace(Chr(34), "&quot")
-        strUrl = strUrl.Replace("'", "&apos")
+        strUrl = strUrl.Replace("&", "&amp;")
+        strUrl = strUrl.Replace("<", "&lt;")
+        strUrl = strUrl.Replace(">", "&gt;")
+        strUrl = strUrl.Replace(Chr(34), "&quot;")
+        strUrl = strUrl.Replace("'", "&apos;")
         strUrl = System.Uri.EscapeUriString(strUrl)
         Return strUrl
     End Function
@@ -893,7 +894,7 @@ Public Class resumeCrawler
             sitemap3 = sitemapdoc.CreateNode(XmlNodeType.Element, "changefreq", "changefreq", "")
             sitemap4 = sitemapdoc.CreateNode(XmlNodeType.Element, "priority", "priority", "")
 
-            sitemap1.InnerText = entityEscape(link)
+            sitemap1.InnerXml = entityEscape(link)
             sitemap2.InnerText = modDate
             sitemap3.InnerText = freq
             sitemap4.InnerText = linkPriority
@@ -1159,7 +1160,7 @@ Public Class resumeCrawler
         Dim strFile As String = configfilelocation & "\urls.txt"
         Try
             If Not System.IO.File.Exists(strFile) Then
-                File.Create(strFile)
+                File.Create(strFile).Close()
             End If
 
             Dim sr As New StreamReader(strFile)
@@ -1311,7 +1312,7 @@ Public Class resumeCrawler
     Private Sub sendping()
         Try
             Dim url As Uri = New Uri(startingUri, "sitemap.xml")
-            Dim strurl As String = System.Uri.EscapeUriString(url.ToString)
+            Dim strurl As String = System.Uri.EscapeDataString(url.ToString)
             Dim objResp As HttpWebResponse = Nothing
             Dim objReq As HttpWebRequest
             objReq = CType(HttpWebRequest.Create("http://www.google.com/webmasters/sitemaps/ping?sitemap=" & strurl), _
@@ -1324,6 +1325,7 @@ Public Class resumeCrawler
             objReq.Method = "GET"
             Try
                 objResp = CType(objReq.GetResponse(), HttpWebResponse)
+                objResp.Close()
             Catch ex As WebException
                 log.write("Exception in ping " & ex.Message, configfilelocation)
             End Try

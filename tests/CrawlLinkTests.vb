@@ -6,19 +6,31 @@ Public Class CrawlLinkTests
         "<meta name=""description"" content=""All about seo""><meta name=""robots"" content=""noindex,nofollow""></head>" &
         "<body><h1>SEO tools</h1><b>seo</b> and <i>web</i><p>seo again</p>" &
         "<a href=""a.html"">A</a> <a href=""b.html?x=1#top"">B</a> <a href=""mailto:me@example.org"">M</a> " &
-        "<a href=""javascript:go()"">J</a> <a href=""#frag"">F</a></body></html>"
+        "<a href=""javascript:go()"">J</a> <a href=""#frag"">F</a> <a href=""Shop/Item.html"">S</a> <a href=""c.html;sid=1"">C</a></body></html>"
+
+    Private Function engine() As crawlLink
+        Dim crawl As New crawlLink
+        crawl.SetTimeout = 10
+        crawl.SetLogFileLocation = Path.GetTempPath()
+        crawl.Keywords = New String() {"seo", "web"}
+        crawl.useMetaTags = True
+        Return crawl
+    End Function
+
+    Private Function crawl(ByVal engine As crawlLink, ByVal address As String) As urlClass
+        Dim result As urlClass = Nothing
+        Dim handler As crawlLink.linkExtractedEventHandler = Sub(objurl As urlClass) result = objurl
+        AddHandler engine.linkExtracted, handler
+        engine.SetUri = address
+        RemoveHandler engine.linkExtracted, handler
+        Return result
+    End Function
 
     Private Function crawl(ByVal site As TestSite, ByVal useQuery As Boolean) As urlClass
-        Dim result As urlClass = Nothing
-        Dim engine As New crawlLink
-        AddHandler engine.linkExtracted, Sub(objurl As urlClass) result = objurl
-        engine.SetTimeout = 10
-        engine.SetLogFileLocation = Path.GetTempPath()
-        engine.Keywords = New String() {"seo", "web"}
-        engine.useMetaTags = True
-        engine.useQueryString = useQuery
-        engine.SetUri = site.Root & "index.html"
-        engine.close()
+        Dim home As crawlLink = engine()
+        home.useQueryString = useQuery
+        Dim result As urlClass = crawl(home, site.Root & "index.html")
+        home.close()
         Return result
     End Function
 
@@ -33,7 +45,8 @@ Public Class CrawlLinkTests
             Assert.Equal(site.Root & "index.html", objurl.Url)
             Assert.Equal("Home of SEO", objurl.Title)
             Assert.Equal("All about seo", objurl.Description)
-            Assert.Equal(New String() {"a.html", "b.html"}, links(objurl))
+            ' Links keep their case, and a ";" parameter is cut off.
+            Assert.Equal(New String() {"a.html", "b.html", "Shop/Item.html", "c.html"}, links(objurl))
             Dim seo As htmlTagCount = objurl.tagCountList(0)
             Assert.Equal("seo", seo.keyword)
             Assert.Equal(1, seo.title)
@@ -49,7 +62,32 @@ Public Class CrawlLinkTests
     <Fact>
     Public Sub QueryStringsStayWithUseQueryString()
         Using site As New TestSite(New Dictionary(Of String, String) From {{"/index.html", Home}})
-            Assert.Equal(New String() {"a.html", "b.html?x=1"}, links(crawl(site, True)))
+            Assert.Equal(New String() {"a.html", "b.html?x=1", "Shop/Item.html", "c.html"}, links(crawl(site, True)))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' One engine fetches every page of a crawl: nothing of one response may reach the next page.
+    ''' </summary>
+    <Fact>
+    Public Sub EachPageIsReadFromItsOwnResponse()
+        Dim pages As New Dictionary(Of String, String) From {{"/style.css", "a { color: red }"}, {"/index.html", Home},
+            {"/other.html", "<html><title>Other</title><a href=""d.html"">D</a></html>"}}
+        Using site As New TestSite(pages)
+            Dim reader As crawlLink = engine()
+            Assert.Equal("", crawl(reader, site.Root & "style.css").Url)
+            Assert.Equal("Home of SEO", crawl(reader, site.Root & "index.html").Title)
+            Assert.Equal(New String() {"d.html"}, links(crawl(reader, site.Root & "other.html")))
+            Assert.Equal("", crawl(reader, site.Root & "missing.html").Title)
+            reader.close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryOccurrenceOfAKeywordOnALargePageIsCounted()
+        Dim body As String = String.Join(" ", Enumerable.Repeat("seo", 30000))
+        Using site As New TestSite(New Dictionary(Of String, String) From {{"/index.html", "<html><body>" & body & "</body></html>"}})
+            Assert.Equal(30000, CType(crawl(site, False).tagCountList(0), htmlTagCount).other)
         End Using
     End Sub
 

@@ -11,10 +11,15 @@ Partial Public Class SitemapConfigurationTests
         Return doc.GetElementsByTagName("loc").Cast(Of XmlNode).Select(Function(loc) loc.InnerText).ToArray()
     End Function
 
+    ''' <summary>
+    ''' finishedHeader gives the paused sitemap the namespaced urlset header that the end of a crawl
+    ''' writes, as a crawl that ended after an Abort leaves it.
+    ''' </summary>
     <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Public Sub PauseExitAndResumeGiveTheCrawlWithoutAPause(ByVal htmlSitemap As Boolean)
+    <InlineData(False, False)>
+    <InlineData(True, False)>
+    <InlineData(True, True)>
+    Public Sub PauseExitAndResumeGiveTheCrawlWithoutAPause(ByVal htmlSitemap As Boolean, ByVal finishedHeader As Boolean)
         ' A chain of pages, each linking to the next, and Max. links below its length.
         Dim pages As New Dictionary(Of String, String)
         For i As Integer = 1 To 8
@@ -47,6 +52,7 @@ Partial Public Class SitemapConfigurationTests
             crawl.Close()
             Assert.True(worker.Join(20000))
             Assert.Equal(paused, File.ReadAllText(working & "/paused/sitemap.xml"))
+            If finishedHeader Then invoke(crawl, "changeUrlset")
 
             Using resumed As New resumeCrawler
                 resumed.Tag = working & "\paused"
@@ -55,6 +61,9 @@ Partial Public Class SitemapConfigurationTests
                 If htmlSitemap Then resumed.createHtmlSitemap()
                 invoke(resumed, "oldUrlset")
                 invoke(resumed, "startCrawlLink")
+                ' Pause of the resumed crawl saves the link left after Max. links.
+                resumed.saveUnProcessedLinks()
+                Assert.Equal(site.Root & "p6.html" & vbCrLf, File.ReadAllText(working & "/paused/unprocessed.txt"))
             End Using
             Assert.Equal(expected, locs("paused"))
         End Using

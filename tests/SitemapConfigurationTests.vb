@@ -62,6 +62,9 @@ Partial Public Class SitemapConfigurationTests
         Dim crawl As crawler = startProject("shop", "http://127.0.0.1:1/index.html", 25)
         Dim folder As String = working & "\shop"
         Assert.Equal(folder, field(crawl, "configfilelocation"))
+        ' An ignore list that repeats an entry is read as the list without the repeat.
+        Dim config As String = folder & "\sitemapconfig.xml"
+        File.WriteAllText(config, File.ReadAllText(config).Replace(">private<", ">private,private<").Replace(">.pdf<", ">.pdf,.pdf<"))
         Using reader As New resumeCrawler
             reader.Tag = folder
             reader.Show()
@@ -101,6 +104,46 @@ Partial Public Class SitemapConfigurationTests
             Next
             Assert.Equal(New String() {site.Root & "p1.html", site.Root & "p2.html", site.Root & "p3.html"}, locs.ToArray())
             crawl.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A robots.txt with CR LF line ends that names this agent first, has an empty Disallow and
+    ''' repeats a path in another block; and a link whose query joins two parameters with an
+    ''' ampersand. New sitemap, Change existing and Resume each crawl the site.
+    ''' </summary>
+    <Theory>
+    <InlineData("New sitemap")>
+    <InlineData("Change existing")>
+    <InlineData("Resume")>
+    Public Sub RobotsRulesApplyAndSitemapLocsAreTheAddresses(ByVal job As String)
+        Dim pages As New Dictionary(Of String, String) From {
+            {"/", "<html><title>Home</title><a href=""a.html?x=1&y=2"">A</a><a href=""private.html"">P</a><a href=""secret.html"">S</a></html>"},
+            {"/a.html", "<html><title>A</title></html>"}, {"/private.html", "<html></html>"}, {"/secret.html", "<html></html>"},
+            {"/robots.txt", "User-agent: Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)" & vbCrLf & "Disallow:" & vbCrLf & "Disallow: /private" & vbCrLf & vbCrLf &
+                "User-agent: *" & vbCrLf & "Disallow: /private" & vbCrLf & "Disallow: /secret" & vbCrLf}}
+        Using site As New TestSite(pages)
+            Dim made As crawler = startProject("robots", site.Root, 25)
+            Dim crawl As Object = made
+            If job = "Change existing" Then
+                Using config As New SitemapConfiguration
+                    config.Tag = working & "\robots\sitemapconfig.xml"
+                    config.Show()
+                    config.btnStart.PerformClick()
+                End Using
+                crawl = Global.AldaNia.My.MyProject.Forms.Main.MdiChildren.OfType(Of oldcrawler)().Single()
+            ElseIf job = "Resume" Then
+                crawl = New resumeCrawler
+                crawl.Tag = working & "\robots"
+                crawl.Show()
+            End If
+            invoke(crawl, "createSitemap")
+            crawl.createHtmlSitemap()
+            If job = "Resume" Then invoke(crawl, "oldUrlset")
+            invoke(crawl, "startCrawlLink")
+            Assert.Equal(New String() {site.Root, site.Root & "a.html?x=1&y=2"}, locs("robots"))
+            crawl.Close()
+            made.Close()
         End Using
     End Sub
 

@@ -42,7 +42,7 @@ Public Class TestSite
                 Dim body As Byte() = New Byte() {}
                 If pages.TryGetValue(context.Request.Url.AbsolutePath, page) Then
                     body = Text.Encoding.UTF8.GetBytes(page)
-                    context.Response.ContentType = If(context.Request.Url.AbsolutePath.EndsWith(".xml"), "text/xml", "text/html; charset=utf-8")
+                    context.Response.ContentType = If(context.Request.Url.AbsolutePath.EndsWith(".xml"), "text/xml", If(context.Request.Url.AbsolutePath.EndsWith(".css"), "text/css", "text/html; charset=utf-8"))
                 Else
                     context.Response.StatusCode = 404
                 End If
