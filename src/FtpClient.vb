@@ -30,7 +30,7 @@ Public Class FtpClient
             If Not File.Exists(destpath) Then
                 File.Create(destpath).Close()
             End If
-            f_response = File.Open(destpath, FileMode.Open)
+            f_response = File.Open(destpath, FileMode.Create)
             Dim buffer As Byte() = New Byte(2048) {}
             Dim bytesRead As Integer = -1
 
@@ -52,7 +52,8 @@ Public Class FtpClient
                 m_response.Close()
                 m_response.Dispose()
             End If
-
+            ' The caller must not go on as if the file had come down.
+            Throw
         End Try
     End Sub
 
@@ -61,7 +62,7 @@ Public Class FtpClient
         Try
             Dim reqFTP As New System.Net.WebClient()
             reqFTP.Credentials = New NetworkCredential(username, password)
-            My.Computer.FileSystem.WriteAllBytes(destpath, reqFTP.DownloadData(requestedfile), True)
+            My.Computer.FileSystem.WriteAllBytes(destpath, reqFTP.DownloadData(requestedfile), False)
             MsgBox("File downloaded!")
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -137,7 +138,7 @@ Public Class FtpClient
         Try
             Dim reqFTP As New System.Net.WebClient()
             reqFTP.Credentials = New NetworkCredential(username, password)
-            My.Computer.FileSystem.WriteAllBytes(destpath, reqFTP.DownloadData(requestedfile), True)
+            My.Computer.FileSystem.WriteAllBytes(destpath, reqFTP.DownloadData(requestedfile), False)
             MsgBox("File downloaded!")
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -154,9 +155,7 @@ Public Class FtpClient
                 reqFTP = DirectCast(FtpWebRequest.Create(requestedfile), FtpWebRequest)
                 reqFTP.Method = "STOR"
                 reqFTP.Credentials = New NetworkCredential(username, password)
-                Dim sr As StreamReader = New StreamReader(localfile)
-                Dim byteconvert As Byte() = Text.Encoding.UTF8.GetBytes(sr.ReadToEnd())
-                sr.Close()
+                Dim byteconvert As Byte() = File.ReadAllBytes(localfile)
                 reqFTP.ContentLength = byteconvert.Length
                 Dim requestStream As Stream = reqFTP.GetRequestStream()
                 requestStream.Write(byteconvert, 0, byteconvert.Length)
@@ -289,7 +288,7 @@ Public Class FtpClient
     'viewDirListF  -- To view the list of content in an ftp folder
     ' It returns a string containing the content of the remote ftp folder
     Public Function viewDirListF(ByVal dirname As String, ByVal username As String, ByVal password As String) As String
-        Dim content As String
+        Dim content As String = ""
         Try
             'dirname --> Name of the directory
             'request the  URI of the FTP directory 
@@ -301,6 +300,8 @@ Public Class FtpClient
             Response = response1.GetResponseStream()
             Dim reader As New StreamReader(Response, Encoding.UTF8)
             content = reader.ReadToEnd()
+            reader.Close()
+            response1.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -396,7 +397,8 @@ Public Class FtpClient
                 Dim lines() As String = content.Split(vbCr)
                 For Each t As String In lines
                     If Not String.IsNullOrEmpty(t) Then
-                        If (Not containsDirectory(t)) Then
+                        ' A Unix listing may begin with a "total" line, which names no file.
+                        If (Not containsDirectory(t)) AndAlso Not t.Trim.StartsWith("total ") Then
                             index = t.LastIndexOf(" ")
                             If index > 0 Then
                                 sdirlist += t.Substring(index) & ","
@@ -443,7 +445,7 @@ Public Class FtpClient
             Dim pattern As String = "<DIR>|(d(r|-)(w|-)(x|-)(r|-)(w|-)(x|-)(r|-)(w|-)(x|-))"
             Dim matchList As MatchCollection = System.Text.RegularExpressions.Regex.Matches(source, pattern, RegexOptions.IgnoreCase Or RegexOptions.ExplicitCapture)
             If (matchList.Count > 0) Then
-                Dim matchTexts(matchList.Count) As String
+                Dim matchTexts(matchList.Count - 1) As String
                 For I As Integer = 0 To matchList.Count - 1
                     matchTexts(I) = matchList.Item(I).ToString()
                 Next
@@ -467,7 +469,7 @@ Public Class FtpClient
         Dim certificates As New X509CertificateCollection()
         Dim original_stream As SslStream = DirectCast(ftpReq.GetRequestStream(), SslStream)
         Try
-            original_stream.AuthenticateAsClient(serverName, certificates, SslProtocols.Ssl3, True)
+            original_stream.AuthenticateAsClient(serverName, certificates, SslProtocols.Tls12, True)
             ' The server name must match the name on the server certificate.
             ' No client certificate is needed.
             ' The certificate revocation list is checked during 
@@ -496,7 +498,7 @@ Public Class FtpClient
             ' Use Decoder class to convert from bytes to UTF8
             ' in case a character spans two buffers.
             Dim utf8Decoder As Decoder = Encoding.UTF8.GetDecoder()
-            Dim chars As Char() = New Char(utf8Decoder.GetCharCount(buffer, 0, bytes)) {}
+            Dim chars As Char() = New Char(utf8Decoder.GetCharCount(buffer, 0, bytes) - 1) {}
             utf8Decoder.GetChars(buffer, 0, bytes, chars, 0)
             messageData.Append(chars)
             ' Check for EOF or an empty message.

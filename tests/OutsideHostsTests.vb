@@ -32,7 +32,9 @@ Public Class OutsideHostsTests
     <Fact>
     Public Sub UploadPutsTheFileOnTheFtpServer()
         Directory.CreateDirectory(folder & "/server")
-        File.WriteAllText(folder & "/sitemap.xml", "<urlset>é</urlset>")
+        ' A file that is not UTF-8 goes up byte for byte.
+        Dim bytes As Byte() = Text.Encoding.GetEncoding("iso-8859-1").GetBytes("<urlset>é</urlset>")
+        File.WriteAllBytes(folder & "/sitemap.xml", bytes)
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
@@ -54,7 +56,7 @@ Public Class OutsideHostsTests
                 Assert.True(listening, "no FTP server: python3-pyftpdlib is needed")
                 Dim ftp As New FtpClient
                 ftp.uploadF("ftp://127.0.0.1:" & port, folder & "\sitemap.xml", "user", "secret")
-                Assert.Equal("<urlset>é</urlset>", File.ReadAllText(folder & "/server/sitemap.xml"))
+                Assert.Equal(bytes, File.ReadAllBytes(folder & "/server/sitemap.xml"))
             Finally
                 server.Kill()
             End Try
