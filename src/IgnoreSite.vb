@@ -70,6 +70,8 @@ Public Class IgnoreSite
             newXMLDocument = Nothing
         Catch ex As Exception
             MsgBox(ex.Message & vbCrLf & ex.StackTrace)
+            ' Nothing was saved, so the caller must not take the url as added.
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End Try
        
     End Sub
@@ -86,9 +88,8 @@ Public Class IgnoreSite
             Root = oldXMLDocument.DocumentElement
             For Each node In Root.ChildNodes
                 Dim s As String = node.InnerText
-                ' Every entry contained in the old url is replaced, so more than one entry can
-                ' take the new value.
-                If oldval.IndexOf(s) > -1 Then
+                ' Only the entry that is the old url takes the new value.
+                If s = oldval Then
                     node.InnerText = newurl
                 End If
             Next
@@ -96,6 +97,8 @@ Public Class IgnoreSite
             newXMLDocument = Nothing
         Catch ex As Exception
             MsgBox(ex.Message & vbCrLf & ex.StackTrace)
+            ' Nothing was saved, so the caller must not take the url as added.
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End Try
     End Sub
     Private Sub createFile()
@@ -116,7 +119,8 @@ Public Class IgnoreSite
             xmlDoc.Save(configFileLocation & "\ignoresites.xml")
             xmlDoc = Nothing
         Catch ex As Exception
-            'Fail Silently
+            ' addUnwanted shows the cause.
+            Throw
         End Try
     End Sub
     Private Sub IgnoreSite_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

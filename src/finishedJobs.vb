@@ -181,7 +181,7 @@ Public Class finishedJobs
             ' Relative resolution replaces the last path segment. A path of "/shop/index.html"
             ' gives "/shop/sitemap.xml", but "/shop" gives "/sitemap.xml".
             Dim sitemap As New Uri(startingUri, "sitemap.xml")
-            Dim encodedurl As String = System.Uri.EscapeUriString(sitemap.ToString)
+            Dim encodedurl As String = System.Uri.EscapeDataString(sitemap.ToString)
             Dim httpr As HttpWebRequest
             Dim res As HttpWebResponse = Nothing
             httpr = CType(WebRequest.Create("http://www.google.com/webmasters/sitemaps/ping?sitemap=" & encodedurl), HttpWebRequest)
@@ -193,7 +193,7 @@ Public Class finishedJobs
             httpr.UserAgent = "Mozilla/6.0 (MSIE 6.0; Windows NT 5.1)"
             httpr.KeepAlive = True
             ' 30000 ms is 30 seconds. A timeout raises WebException, as 4xx and 5xx replies do,
-            ' and is only logged, so the user sees no message.
+            ' and is logged and shown.
             httpr.Timeout = 30000
             httpr.Method = "GET"
 
@@ -204,6 +204,7 @@ Public Class finishedJobs
                 Exit Sub
             Catch exw As WebException
                 log.write("Exception in ping " & exw.Message, configFileLocation)
+                MessageBox.Show(Me, "Ping failed: " & exw.Message, "Ping Google")
                 Exit Sub
             End Try
         Catch ex As Exception

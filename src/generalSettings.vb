@@ -150,7 +150,8 @@ Public Class generalSettings
             xmlDoc.Save(configFileLocation & "\defaultSitemapSettings.xml")
             xmlDoc = Nothing
         Catch ex As Exception
-
+            ' Save shows the failure rather than report the settings saved.
+            Throw
         End Try
 
     End Sub
@@ -179,7 +180,8 @@ Public Class generalSettings
             End If
 
         Catch ex As Exception
-
+            ' Save shows the failure rather than report the settings saved.
+            Throw
         End Try
     End Sub
     Private Sub loadConfiguration()
@@ -240,8 +242,7 @@ Public Class generalSettings
         End If
     End Sub
     ''' <summary>
-    ''' This only edits an existing workingfolder.xml that has a workingfolder element. It never
-    ''' creates the file.
+    ''' This edits workingfolder.xml, and writes it anew when it is missing.
     ''' </summary>
     Private Sub savefolder(ByVal foldername As String)
 
@@ -249,13 +250,18 @@ Public Class generalSettings
 
 
             Dim xmlDoc As New Xml.XmlDocument
-            xmlDoc.Load(Application.StartupPath & "\workingfolder.xml")
+            If IO.File.Exists(Application.StartupPath & "\workingfolder.xml") Then
+                xmlDoc.Load(Application.StartupPath & "\workingfolder.xml")
+            Else
+                xmlDoc.LoadXml("<?xml version=""1.0""?><root><workingfolder /></root>")
+            End If
             Dim xmlNode As Xml.XmlNode = xmlDoc.DocumentElement
             xmlNode.Item("workingfolder").InnerText = foldername
             xmlDoc.Save(Application.StartupPath & "\workingfolder.xml")
             xmlDoc = Nothing
         Catch ex As Exception
-
+            ' Save shows the failure rather than report the folder saved.
+            Throw
         End Try
 
     End Sub

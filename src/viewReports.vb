@@ -243,7 +243,7 @@ Public Class viewReports
                     ' exception is reported and the method returns False.
                     If (root("htmlsitemap").Attributes("value").Value = "True") Then
                         Dim keywords As String = root("htmlsitemap")("keywords").InnerText
-                        If (keywords <> "") Then
+                        If (keywords.Replace(",", "") <> "") Then
                             keywordFound = True
                             ' Keywords are comma separated, and empty entries are skipped. Spaces
                             ' are not trimmed, so "a, b" adds " b".

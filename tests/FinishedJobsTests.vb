@@ -61,13 +61,17 @@ Public Class FinishedJobsTests
         Try
             Using jobs As New finishedJobs
                 jobs.Show()
-                click(jobs, 6, 0)
+                Dim startingUri As New Uri(jobs.dgridFinishedJobs.Rows(0).Cells(8).Value.ToString)
+                ' Closed first, so the message that tells of the refusal has no owner to open over;
+                ' then the Ping button's work for the first row.
+                jobs.Close()
+                SitemapConfigurationTests.invoke(jobs, "sendping", startingUri)
             End Using
         Finally
             WebRequest.DefaultWebProxy = direct
             proxy.Stop()
         End Try
-        Assert.Equal("GET http://www.google.com/webmasters/sitemaps/ping?sitemap=http://127.0.0.1:1/twosite/sitemap.xml HTTP/1.1", requestLine)
+        Assert.Equal("GET http://www.google.com/webmasters/sitemaps/ping?sitemap=http%3A%2F%2F127.0.0.1%3A1%2Ftwosite%2Fsitemap.xml HTTP/1.1", requestLine)
         Assert.Contains("Exception in ping", File.ReadAllText(Path.Combine(Application.StartupPath, "Log", "errorLog.txt")))
     End Sub
 

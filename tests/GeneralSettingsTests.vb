@@ -11,11 +11,14 @@ Public Class GeneralSettingsTests
 
     Public Sub New()
         File.Delete(settingsFile)
-        File.WriteAllText(folderFile, "<?xml version=""1.0""?><root><workingfolder></workingfolder></root>")
     End Sub
 
-    <Fact>
-    Public Sub SaveWritesWhatTheWindowReadsBack()
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub SaveWritesWhatTheWindowReadsBack(ByVal folderFileExists As Boolean)
+        File.Delete(folderFile)
+        If folderFileExists Then File.WriteAllText(folderFile, "<?xml version=""1.0""?><root><workingfolder></workingfolder></root>")
         Dim window As New generalSettings
         window.Show()
         window.dtUpdated.Value = New DateTime(2026, 3, 4)

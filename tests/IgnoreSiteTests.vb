@@ -20,10 +20,12 @@ Public Class IgnoreSiteTests
         File.Delete(ignoreFile)
         answer("New", "private")
         answer("New", "admin")
+        answer("New", "priv")
+        ' Only the edited entry changes, not a shorter one that its url contains.
         answer("Edit;private", "secret")
         Dim doc As New XmlDocument
         doc.Load(ignoreFile)
-        Assert.Equal(New String() {"secret", "admin"}, doc.DocumentElement.ChildNodes.Cast(Of XmlNode).Select(Function(node) node.InnerText).ToArray())
+        Assert.Equal(New String() {"secret", "admin", "priv"}, doc.DocumentElement.ChildNodes.Cast(Of XmlNode).Select(Function(node) node.InnerText).ToArray())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
