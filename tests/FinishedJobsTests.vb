@@ -1,5 +1,4 @@
 Imports System.Net
-Imports System.Reflection
 
 ''' <summary>
 ''' The Complete processes window over a finishedjobs.xml that the test writes where the program
@@ -17,17 +16,12 @@ Public Class FinishedJobsTests
             "<folderpath>" & Path.Combine(working, title) & "</folderpath><startingUri>http://127.0.0.1:1/" & title & "/index.html</startingUri></url>"
     End Function
 
-    Private Sub click(ByVal jobs As finishedJobs, ByVal column As Integer, ByVal row As Integer)
-        Dim handler As MethodInfo = GetType(finishedJobs).GetMethod("dgridFinishedJobs_CellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-        handler.Invoke(jobs, New Object() {jobs.dgridFinishedJobs, New DataGridViewCellEventArgs(column, row)})
-    End Sub
-
     <Fact>
     Public Sub DeleteRemovesOnlyThatProjectsRecordAndFolder()
         File.WriteAllText(jobsFile, "<?xml version=""1.0""?><root>" & record("twosite") & record("twosite2") & "</root>")
         Using jobs As New finishedJobs
             jobs.Show()
-            click(jobs, 7, 1)
+            SitemapConfigurationTests.invoke(jobs, "dgridFinishedJobs_CellContentClick", jobs.dgridFinishedJobs, New DataGridViewCellEventArgs(7, 1))
             Assert.Equal(1, jobs.dgridFinishedJobs.Rows.Count)
         End Using
         Dim doc As New XmlDocument

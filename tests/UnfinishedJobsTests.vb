@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The Incomplete processes window over a statusxml.xml that the test writes where the program
 ''' keeps it.
@@ -47,8 +45,7 @@ Public Class UnfinishedJobsTests
         writeStatus(entry("alpha", "Paused", 2), entry("alphabet", "Paused", 3))
         Using jobs As New unfinishedJobs
             jobs.Show()
-            Dim click As MethodInfo = GetType(unfinishedJobs).GetMethod("dgridUnfinishedJobs_CellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-            click.Invoke(jobs, New Object() {jobs.dgridUnfinishedJobs, New DataGridViewCellEventArgs(5, 0)})
+            SitemapConfigurationTests.invoke(jobs, "dgridUnfinishedJobs_CellContentClick", jobs.dgridUnfinishedJobs, New DataGridViewCellEventArgs(5, 0))
             Assert.Equal(New String() {"alphabet/Paused/3"}, rowValues(jobs))
         End Using
         Dim doc As New XmlDocument
