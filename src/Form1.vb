@@ -118,11 +118,12 @@ Public Class Form1
     Private Sub check(ByVal i As Integer, ByVal keyword As String, ByVal source As String)
         Try
             source = source.ToLower
-            i = source.IndexOf(keyword.ToLower, i)
+            keyword = keyword.ToLower
+            i = source.IndexOf(keyword, i)
             While i > -1
 
                 o += 1
-                i = source.IndexOf(keyword.ToLower, i + 1)
+                i = source.IndexOf(keyword, i + 1)
             End While
         Catch ex As Exception
             Console.Write(ex.Message & ex.StackTrace)

@@ -569,10 +569,11 @@ Public Class crawlLink
             ' The next search starts one character after the last hit, so matches may overlap:
             ' "aa" is counted twice in "aaa".
             source = source.ToLower
-            i = source.IndexOf(keyword.ToLower, i)
+            keyword = keyword.ToLower
+            i = source.IndexOf(keyword, i)
             While i > -1
                 other = other + 1
-                i = source.IndexOf(keyword.ToLower, i + 1)
+                i = source.IndexOf(keyword, i + 1)
             End While
         Catch ex As Exception
 
