@@ -15,8 +15,8 @@ Public Class FtpClient
     'username             --> ftp username
     'password            --> ftp password
     Public Sub downloadF(ByVal requestedfile As String, ByVal destpath As String, ByVal username As String, ByVal password As String)
-        Dim m_response As Stream
-        Dim f_response As Stream
+        Dim responseStream As Stream
+        Dim fileStream As Stream
         Try
             Console.WriteLine("inside donwloadf " & requestedfile & "    " & destpath)
             'For downloading we will use RETR method
@@ -26,31 +26,31 @@ Public Class FtpClient
             reqFTP.Credentials = New NetworkCredential(username, password)
             Dim ftpResponse As FtpWebResponse
             ftpResponse = DirectCast(reqFTP.GetResponse(), FtpWebResponse)
-            m_response = ftpResponse.GetResponseStream()
+            responseStream = ftpResponse.GetResponseStream()
             If Not File.Exists(destpath) Then
                 File.Create(destpath).Close()
             End If
-            f_response = File.Open(destpath, FileMode.Create)
+            fileStream = File.Open(destpath, FileMode.Create)
             Dim buffer As Byte() = New Byte(2048) {}
             Dim bytesRead As Integer = -1
 
-            bytesRead = m_response.Read(buffer, 0, buffer.Length)
+            bytesRead = responseStream.Read(buffer, 0, buffer.Length)
             While bytesRead > 0
-                f_response.Write(buffer, 0, bytesRead)
-                bytesRead = m_response.Read(buffer, 0, buffer.Length)
+                fileStream.Write(buffer, 0, bytesRead)
+                bytesRead = responseStream.Read(buffer, 0, buffer.Length)
             End While
-            f_response.Close()
-            m_response.Close()
+            fileStream.Close()
+            responseStream.Close()
         Catch ex As Exception
             Console.WriteLine("Inside downloadF " & ex.Message & "    " & ex.StackTrace)
             Console.WriteLine("Close all streams")
-            If f_response IsNot Nothing Then
-                f_response.Close()
-                f_response.Dispose()
+            If fileStream IsNot Nothing Then
+                fileStream.Close()
+                fileStream.Dispose()
             End If
-            If m_response IsNot Nothing Then
-                m_response.Close()
-                m_response.Dispose()
+            If responseStream IsNot Nothing Then
+                responseStream.Close()
+                responseStream.Dispose()
             End If
             ' The caller must not go on as if the file had come down.
             Throw
@@ -60,9 +60,9 @@ Public Class FtpClient
     Public Sub downloadW(ByVal requestedfile As String, ByVal destpath As String, ByVal username As String, ByVal password As String)
         'Webclient
         Try
-            Dim reqFTP As New System.Net.WebClient()
-            reqFTP.Credentials = New NetworkCredential(username, password)
-            My.Computer.FileSystem.WriteAllBytes(destpath, reqFTP.DownloadData(requestedfile), False)
+            Dim client As New System.Net.WebClient()
+            client.Credentials = New NetworkCredential(username, password)
+            My.Computer.FileSystem.WriteAllBytes(destpath, client.DownloadData(requestedfile), False)
             MsgBox("File downloaded!")
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -136,9 +136,9 @@ Public Class FtpClient
     Public Sub downloadFolderW(ByVal requestedfile As String, ByVal destpath As String, ByVal username As String, ByVal password As String)
         'Webclient
         Try
-            Dim reqFTP As New System.Net.WebClient()
-            reqFTP.Credentials = New NetworkCredential(username, password)
-            My.Computer.FileSystem.WriteAllBytes(destpath, reqFTP.DownloadData(requestedfile), False)
+            Dim client As New System.Net.WebClient()
+            client.Credentials = New NetworkCredential(username, password)
+            My.Computer.FileSystem.WriteAllBytes(destpath, client.DownloadData(requestedfile), False)
             MsgBox("File downloaded!")
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -155,13 +155,13 @@ Public Class FtpClient
                 reqFTP = DirectCast(FtpWebRequest.Create(requestedfile), FtpWebRequest)
                 reqFTP.Method = "STOR"
                 reqFTP.Credentials = New NetworkCredential(username, password)
-                Dim byteconvert As Byte() = File.ReadAllBytes(localfile)
-                reqFTP.ContentLength = byteconvert.Length
+                Dim fileBytes As Byte() = File.ReadAllBytes(localfile)
+                reqFTP.ContentLength = fileBytes.Length
                 Dim requestStream As Stream = reqFTP.GetRequestStream()
-                requestStream.Write(byteconvert, 0, byteconvert.Length)
+                requestStream.Write(fileBytes, 0, fileBytes.Length)
                 requestStream.Close()
-                Dim respons As FtpWebResponse = DirectCast(reqFTP.GetResponse(), FtpWebResponse)
-                Console.WriteLine(respons.StatusDescription)
+                Dim response As FtpWebResponse = DirectCast(reqFTP.GetResponse(), FtpWebResponse)
+                Console.WriteLine(response.StatusDescription)
 
             End If
         Catch ex As Exception
@@ -292,16 +292,16 @@ Public Class FtpClient
         Try
             'dirname --> Name of the directory
             'request the  URI of the FTP directory 
-            Dim Response As Stream
+            Dim responseStream As Stream
             Dim request As FtpWebRequest = DirectCast(FtpWebRequest.Create(dirname), FtpWebRequest)
             request.Method = "LIST"
             request.Credentials = New NetworkCredential(username, password)
-            Dim response1 As FtpWebResponse = DirectCast(request.GetResponse(), FtpWebResponse)
-            Response = response1.GetResponseStream()
-            Dim reader As New StreamReader(Response, Encoding.UTF8)
+            Dim response As FtpWebResponse = DirectCast(request.GetResponse(), FtpWebResponse)
+            responseStream = response.GetResponseStream()
+            Dim reader As New StreamReader(responseStream, Encoding.UTF8)
             content = reader.ReadToEnd()
             reader.Close()
-            response1.Close()
+            response.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -352,22 +352,22 @@ Public Class FtpClient
         ' In this example form the output it has been found that the content returned from the ftp server contains \r as the delimiter
         ' So here we will return the directories separated by comma
 
-        Dim sdirlist As String = ""
+        Dim dirList As String = ""
         Dim directories() As String
         Try
             Dim lines() As String = content.Split(vbCr)
             If lines.Length > 0 Then
-                For Each t As String In lines
-                    If Not String.IsNullOrEmpty(t) Then
-                        If containsDirectory(t) Then
-                            sdirlist += t.Substring(t.LastIndexOf(" ")) & ","
+                For Each line As String In lines
+                    If Not String.IsNullOrEmpty(line) Then
+                        If containsDirectory(line) Then
+                            dirList += line.Substring(line.LastIndexOf(" ")) & ","
                         End If
                     End If
                 Next
-                If sdirlist.EndsWith(",") Then
-                    sdirlist = sdirlist.Substring(0, sdirlist.Length - 1)
+                If dirList.EndsWith(",") Then
+                    dirList = dirList.Substring(0, dirList.Length - 1)
                 End If
-                directories = sdirlist.Split(",")
+                directories = dirList.Split(",")
             End If
         Catch ex As Exception
             MsgBox(ex.Message & "   " & ex.StackTrace)
@@ -387,31 +387,30 @@ Public Class FtpClient
         ' In this example form the output it has been found that the content returned from the ftp server contains \r as the delimiter
         ' So here we will return the files separated by comma
 
-        Dim sdirlist As String = " "
-        Dim directories() As String
-        Dim extractedFile As String()
+        Dim fileList As String = " "
+        Dim files() As String
         Dim index As Integer
 
         Try
             If content.Trim.Length > 0 Then
                 Dim lines() As String = content.Split(vbCr)
-                For Each t As String In lines
-                    If Not String.IsNullOrEmpty(t) Then
+                For Each line As String In lines
+                    If Not String.IsNullOrEmpty(line) Then
                         ' A Unix listing may begin with a "total" line, which names no file.
-                        If (Not containsDirectory(t)) AndAlso Not t.Trim.StartsWith("total ") Then
-                            index = t.LastIndexOf(" ")
+                        If (Not containsDirectory(line)) AndAlso Not line.Trim.StartsWith("total ") Then
+                            index = line.LastIndexOf(" ")
                             If index > 0 Then
-                                sdirlist += t.Substring(index) & ","
+                                fileList += line.Substring(index) & ","
                             End If
 
                         End If
                     End If
                 Next
-                If sdirlist.EndsWith(",") Then
-                    sdirlist = sdirlist.Substring(0, sdirlist.Length - 1)
+                If fileList.EndsWith(",") Then
+                    fileList = fileList.Substring(0, fileList.Length - 1)
                 End If
-                directories = sdirlist.Split(",")
-                Return directories
+                files = fileList.Split(",")
+                Return files
             End If
         Catch ex As Exception
             MsgBox(ex.Message & "  " & ex.StackTrace)
@@ -439,7 +438,7 @@ Public Class FtpClient
         End Try
         Return status
     End Function
-    Public Function myreg(ByVal source As String) As String()
+    Public Function directoryMarks(ByVal source As String) As String()
         'The method can be used to determine whether the source is either a directory or file
         Try
             Dim pattern As String = "<DIR>|(d(r|-)(w|-)(x|-)(r|-)(w|-)(x|-)(r|-)(w|-)(x|-))"
