@@ -89,7 +89,7 @@ Public Class resumeCrawler
             If isAbortDone Then
                 CType(Globaldata.frm, unfinishedJobs).updateGrid(projecttitle)
             End If
-            CType(Globaldata.frm, unfinishedJobs).Refresh()
+            Globaldata.frm.Refresh()
         Catch ex As Exception
         End Try
     End Sub
@@ -131,19 +131,19 @@ Public Class resumeCrawler
                 'Fill the ignore lists - links and extensions
                 If Not xmlNode("IgnoreWordsInLinks").InnerText Is Nothing Then
                     If xmlNode("IgnoreWordsInLinks").InnerText.Trim().Length > 0 Then
-                        For Each strdomain As String In xmlNode("IgnoreWordsInLinks").InnerText.Split(CChar(","))
-                            If strdomain.Trim.Length > 0 Then
+                        For Each word As String In xmlNode("IgnoreWordsInLinks").InnerText.Split(","c)
+                            If word.Trim.Length > 0 Then
                                 ' The indexer keeps a repeated word once, where Add would throw.
-                                hstblUnwantedLink(strdomain.Trim) = strdomain.Trim
+                                hstblUnwantedLink(word.Trim) = word.Trim
                             End If
                         Next
                     End If
                 End If
                 If Not xmlNode("IgnoreLinkshavingExt").InnerText Is Nothing Then
                     If xmlNode("IgnoreLinkshavingExt").InnerText.Trim().Length > 0 Then
-                        For Each strdomain As String In xmlNode("IgnoreLinkshavingExt").InnerText.Split(CChar(","))
-                            If strdomain.Trim.Length > 0 Then
-                                hstblUnwantedLinkExt(strdomain.Trim) = strdomain.Trim
+                        For Each ext As String In xmlNode("IgnoreLinkshavingExt").InnerText.Split(","c)
+                            If ext.Trim.Length > 0 Then
+                                hstblUnwantedLinkExt(ext.Trim) = ext.Trim
                             End If
                         Next
                     End If
@@ -309,7 +309,7 @@ Public Class resumeCrawler
         End Try
     End Sub
     ''' <summary>
-    ''' 6 is DialogResult.Yes. The status is saved only when currentLink points at a real link.
+    ''' The status is saved only when currentLink points at a real link.
     ''' flagThreadAborted stops processDone from advancing; the worker thread itself is not stopped
     ''' here.
     ''' </summary>
@@ -317,7 +317,7 @@ Public Class resumeCrawler
         Try
             Dim intReply As Integer = 0
             intReply = MessageBox.Show("Are you sure to Abort !!!", "Abort ", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-            If intReply = 6 Then
+            If intReply = DialogResult.Yes Then
                 If linkList.Count > 0 AndAlso currentLink < linkList.Count Then
                     saveStatus(linkList(currentLink).ToString, "Aborted", currentLink)
                 End If
@@ -358,7 +358,7 @@ Public Class resumeCrawler
                 End If
             End If
             If Not linkList Is Nothing Then
-                Label4.Text = "Unique Links Found  " & CStr(linkList.Count)
+                Label4.Text = "Unique Links Found  " & linkList.Count
             End If
         Catch ex As Exception
             log.write(ex.Message, configfilelocation)
@@ -521,7 +521,7 @@ Public Class resumeCrawler
             linkThread.SetTotalChars = totalChars
             linkThread.AddKeywordToPageTitle = useKeysWithTitle
             If htmlkeywords.Trim.Length > 0 Then
-                linkThread.Keywords = htmlkeywords.Split(CChar(","))
+                linkThread.Keywords = htmlkeywords.Split(","c)
             End If
             linkThread.createHtmlPage = ishtmlsitemap
             linkThread.useQueryString = useQuery
@@ -579,8 +579,8 @@ Public Class resumeCrawler
                     If Matches.Count > 0 Then
                         For intCnt As Integer = 0 To Matches.Count - 1
                             If Matches.Item(intCnt).Groups.Item(2).Value.Trim <> "" Then
-                                Dim stringUri As Uri = New Uri(startingUri, Matches.Item(intCnt).Groups.Item(2).Value)
-                                hstblUnwantedLink(stringUri.ToString()) = stringUri.ToString()
+                                Dim disallowedUri As Uri = New Uri(startingUri, Matches.Item(intCnt).Groups.Item(2).Value)
+                                hstblUnwantedLink(disallowedUri.ToString()) = disallowedUri.ToString()
                             End If
                         Next
                     End If
@@ -689,23 +689,23 @@ Public Class resumeCrawler
     ''' the whole text, so "pdf" matches a link ending in file.pdf but not file.pdf?x=1.
     ''' </summary>
     Private Function check(ByVal uri As Uri) As Boolean
-        Dim bool As Boolean = False
+        Dim blnResult As Boolean = False
         Try
             If Not hstblUnwantedLinkExt Is Nothing AndAlso hstblUnwantedLinkExt.Count > 0 Then
                 For Each strext As Object In hstblUnwantedLinkExt.Keys
                     If uri.ToString().EndsWith(strext.ToString) Then
-                        bool = True
+                        blnResult = True
                         Exit For
                     End If
                 Next
             End If
             If uri.Host <> startingUri.Host Then
-                bool = True
+                blnResult = True
             End If
         Catch ex As Exception
             log.write(ex.Message, configfilelocation)
         End Try
-        Return bool
+        Return blnResult
     End Function
 
     Private Function entityEscape(ByVal strUrl As String) As String
@@ -734,8 +734,8 @@ Public Class resumeCrawler
             End If
             'check for unwanted links
             If Not hstblUnwantedLink Is Nothing AndAlso hstblUnwantedLink.Count > 0 Then
-                For Each strnkWord As String In hstblUnwantedLink.Keys()
-                    If link.IndexOf(strnkWord) > -1 Then
+                For Each path As String In hstblUnwantedLink.Keys()
+                    If link.IndexOf(path) > -1 Then
                         Return True
                     End If
                 Next
@@ -760,34 +760,34 @@ Public Class resumeCrawler
     Public Sub saveStatus(ByVal processedlink As String, ByVal status As String, ByVal linknum As Integer)
         Try
             Dim statusdoc As New XmlDocument()
-            Dim statusnode As XmlNode
+            Dim declarationNode As XmlNode
             Dim root As XmlNode
-            Dim bool As Boolean
+            Dim isNewEntry As Boolean
             Dim child As XmlNode
             Dim urlnode As XmlNode
             ' A new document gets a declaration and a fresh root. The root is attached to the
             ' document only after the entries are added.
             If Not File.Exists(Application.StartupPath & "\statusxml.xml") Then
-                statusnode = statusdoc.CreateXmlDeclaration("1.0", "", "")
-                statusdoc.AppendChild(statusnode)
+                declarationNode = statusdoc.CreateXmlDeclaration("1.0", "", "")
+                statusdoc.AppendChild(declarationNode)
                 root = statusdoc.CreateNode(XmlNodeType.Element, "root", "root", "")
             Else
                 statusdoc.XmlResolver = Nothing
                 statusdoc.Load(Application.StartupPath & "\statusxml.xml")
                 root = statusdoc.DocumentElement
             End If
-            bool = True
-            Dim child1 As XmlNode
-            Dim child2 As XmlNode
-            Dim child3 As XmlNode
-            Dim child4 As XmlNode
-            Dim child5 As XmlNode
-            Dim child6 As XmlNode
+            isNewEntry = True
+            Dim folderNode As XmlNode
+            Dim unprocessedLinkNode As XmlNode
+            Dim linkNumNode As XmlNode
+            Dim startinglinkNode As XmlNode
+            Dim statusNode As XmlNode
+            Dim totalLinksFoundNode As XmlNode
             If root.HasChildNodes Then
                 For Each child In root.ChildNodes
                     If child.HasChildNodes Then
                         If projecttitle = child("startinglink").InnerText() Then
-                            bool = False
+                            isNewEntry = False
                             child("folderpath").InnerText = configfilelocation
                             child("unprocessedlink").InnerText = processedlink
                             child("status").InnerText = status
@@ -797,28 +797,28 @@ Public Class resumeCrawler
                     End If
                 Next
             End If
-            If bool Then
+            If isNewEntry Then
                 urlnode = statusdoc.CreateNode(XmlNodeType.Element, "url", "url", "")
-                child4 = statusdoc.CreateNode(XmlNodeType.Element, "startinglink", "startinglink", "")
-                child1 = statusdoc.CreateNode(XmlNodeType.Element, "folderpath", "folderpath", "")
-                child3 = statusdoc.CreateNode(XmlNodeType.Element, "linknumber", "linknumber", "")
-                child2 = statusdoc.CreateNode(XmlNodeType.Element, "unprocessedlink", "unprocessedlink", "")
-                child5 = statusdoc.CreateNode(XmlNodeType.Element, "status", "status", "")
-                child6 = statusdoc.CreateNode(XmlNodeType.Element, "totallinks", "totallinks", "")
+                startinglinkNode = statusdoc.CreateNode(XmlNodeType.Element, "startinglink", "startinglink", "")
+                folderNode = statusdoc.CreateNode(XmlNodeType.Element, "folderpath", "folderpath", "")
+                linkNumNode = statusdoc.CreateNode(XmlNodeType.Element, "linknumber", "linknumber", "")
+                unprocessedLinkNode = statusdoc.CreateNode(XmlNodeType.Element, "unprocessedlink", "unprocessedlink", "")
+                statusNode = statusdoc.CreateNode(XmlNodeType.Element, "status", "status", "")
+                totalLinksFoundNode = statusdoc.CreateNode(XmlNodeType.Element, "totallinks", "totallinks", "")
 
-                child4.InnerText() = projecttitle
-                child1.InnerText() = configfilelocation
-                child2.InnerText = processedlink
-                child5.InnerText = status
-                child3.InnerText() = linknum
-                child6.InnerText() = linkList.Count
+                startinglinkNode.InnerText() = projecttitle
+                folderNode.InnerText() = configfilelocation
+                unprocessedLinkNode.InnerText = processedlink
+                statusNode.InnerText = status
+                linkNumNode.InnerText() = linknum
+                totalLinksFoundNode.InnerText() = linkList.Count
 
-                urlnode.AppendChild(child4)
-                urlnode.AppendChild(child1)
-                urlnode.AppendChild(child2)
-                urlnode.AppendChild(child5)
-                urlnode.AppendChild(child3)
-                urlnode.AppendChild(child6)
+                urlnode.AppendChild(startinglinkNode)
+                urlnode.AppendChild(folderNode)
+                urlnode.AppendChild(unprocessedLinkNode)
+                urlnode.AppendChild(statusNode)
+                urlnode.AppendChild(linkNumNode)
+                urlnode.AppendChild(totalLinksFoundNode)
                 root.AppendChild(urlnode)
             End If
             statusdoc.AppendChild(root)
@@ -835,12 +835,12 @@ Public Class resumeCrawler
     ''' so the link still in progress must be at currentLink when this runs.
     ''' </summary>
     Public Sub saveUnProcessedLinks()
-        Dim childnode As Integer
+        Dim i As Integer
         Dim unprocessedLinks As String
         Try
             unprocessedLinks = String.Empty
-            For childnode = currentLink To linkList.Count - 1
-                unprocessedLinks &= linkList(childnode).ToString() & vbCrLf
+            For i = currentLink To linkList.Count - 1
+                unprocessedLinks &= linkList(i).ToString() & vbCrLf
             Next
             Dim wr As New StreamWriter(System.IO.File.Open(configfilelocation & "\unprocessed.txt", FileMode.Create))
             wr.Write(unprocessedLinks)
@@ -859,9 +859,9 @@ Public Class resumeCrawler
                 Dim sitemapNode As XmlNode
                 sitemapNode = sitemapdoc.CreateXmlDeclaration("1.0", "", "")
                 sitemapdoc.AppendChild(sitemapNode)
-                Dim sitmapRoot As XmlNode
-                sitmapRoot = sitemapdoc.CreateNode(XmlNodeType.Element, "urlset", "urlset", "")
-                sitemapdoc.AppendChild(sitmapRoot)
+                Dim sitemapRoot As XmlNode
+                sitemapRoot = sitemapdoc.CreateNode(XmlNodeType.Element, "urlset", "urlset", "")
+                sitemapdoc.AppendChild(sitemapRoot)
                 sitemapdoc.Save(configfilelocation & "\sitemap.xml")
                 sitemapdoc = Nothing
             End If
@@ -882,29 +882,29 @@ Public Class resumeCrawler
             sitemapdoc.XmlResolver = Nothing
             sitemapdoc.Load(configfilelocation & "\sitemap.xml")
             sitemapRoot = sitemapdoc.DocumentElement
-            Dim sitemapnode As XmlNode
-            Dim sitemap1 As XmlNode
-            Dim sitemap2 As XmlNode
-            Dim sitemap3 As XmlNode
-            Dim sitemap4 As XmlNode
+            Dim urlNode As XmlNode
+            Dim loc As XmlNode
+            Dim lastmod As XmlNode
+            Dim changefreq As XmlNode
+            Dim priority As XmlNode
 
-            sitemapnode = sitemapdoc.CreateNode(XmlNodeType.Element, "url", "url", "")
-            sitemap1 = sitemapdoc.CreateNode(XmlNodeType.Element, "loc", "loc", "")
-            sitemap2 = sitemapdoc.CreateNode(XmlNodeType.Element, "lastmod", "lastmod", "")
-            sitemap3 = sitemapdoc.CreateNode(XmlNodeType.Element, "changefreq", "changefreq", "")
-            sitemap4 = sitemapdoc.CreateNode(XmlNodeType.Element, "priority", "priority", "")
+            urlNode = sitemapdoc.CreateNode(XmlNodeType.Element, "url", "url", "")
+            loc = sitemapdoc.CreateNode(XmlNodeType.Element, "loc", "loc", "")
+            lastmod = sitemapdoc.CreateNode(XmlNodeType.Element, "lastmod", "lastmod", "")
+            changefreq = sitemapdoc.CreateNode(XmlNodeType.Element, "changefreq", "changefreq", "")
+            priority = sitemapdoc.CreateNode(XmlNodeType.Element, "priority", "priority", "")
 
-            sitemap1.InnerXml = entityEscape(link)
-            sitemap2.InnerText = modDate
-            sitemap3.InnerText = freq
-            sitemap4.InnerText = linkPriority
+            loc.InnerXml = entityEscape(link)
+            lastmod.InnerText = modDate
+            changefreq.InnerText = freq
+            priority.InnerText = linkPriority
 
-            sitemapnode.AppendChild(sitemap1)
-            sitemapnode.AppendChild(sitemap2)
-            sitemapnode.AppendChild(sitemap3)
-            sitemapnode.AppendChild(sitemap4)
+            urlNode.AppendChild(loc)
+            urlNode.AppendChild(lastmod)
+            urlNode.AppendChild(changefreq)
+            urlNode.AppendChild(priority)
 
-            sitemapRoot.AppendChild(sitemapnode)
+            sitemapRoot.AppendChild(urlNode)
             sitemapdoc.AppendChild(sitemapRoot)
             sitemapdoc.Save(configfilelocation & "\sitemap.xml")
             sitemapdoc = Nothing
@@ -963,66 +963,66 @@ Public Class resumeCrawler
                 For Each tagcount As htmlTagCount In objurl.tagCountList
                     Dim pagekey As String
                     Dim mainNode As XmlNode
-                    Dim childNode1 As XmlNode
-                    Dim childNodeTitle As XmlNode
-                    Dim childNode2 As XmlNode
-                    Dim childNode9 As XmlNode
-                    Dim childNode3 As XmlNode
-                    Dim childNode4 As XmlNode
-                    Dim childNode5 As XmlNode
-                    Dim childNode6 As XmlNode
-                    Dim childNode7 As XmlNode
-                    Dim childNode8 As XmlNode
-                    Dim childNode10 As XmlNode
-                    Dim childNode11 As XmlNode
+                    Dim locNode As XmlNode
+                    Dim titleNode As XmlNode
+                    Dim boldNode As XmlNode
+                    Dim italicNode As XmlNode
+                    Dim heading1Node As XmlNode
+                    Dim heading2Node As XmlNode
+                    Dim heading3Node As XmlNode
+                    Dim heading4Node As XmlNode
+                    Dim heading5Node As XmlNode
+                    Dim heading6Node As XmlNode
+                    Dim otherNode As XmlNode
+                    Dim pageSizeNode As XmlNode
 
                     mainNode = xmldoc.CreateNode(XmlNodeType.Element, "keytag", "keytag", "")
-                    childNode1 = xmldoc.CreateNode(XmlNodeType.Element, "loc", "loc", "") 'url
-                    childNodeTitle = xmldoc.CreateNode(XmlNodeType.Element, "title", "title", "")
-                    childNode2 = xmldoc.CreateNode(XmlNodeType.Element, "bold", "bold", "") 'b
-                    childNode9 = xmldoc.CreateNode(XmlNodeType.Element, "italic", "italic", "") 'i
-                    childNode3 = xmldoc.CreateNode(XmlNodeType.Element, "H1", "H1", "") 'h1
-                    childNode4 = xmldoc.CreateNode(XmlNodeType.Element, "H2", "H2", "")
-                    childNode5 = xmldoc.CreateNode(XmlNodeType.Element, "H3", "H3", "")
-                    childNode6 = xmldoc.CreateNode(XmlNodeType.Element, "H4", "H4", "")
-                    childNode7 = xmldoc.CreateNode(XmlNodeType.Element, "H5", "H5", "")
-                    childNode8 = xmldoc.CreateNode(XmlNodeType.Element, "H6", "H6", "")
-                    childNode10 = xmldoc.CreateNode(XmlNodeType.Element, "other", "other", "")
-                    childNode11 = xmldoc.CreateNode(XmlNodeType.Element, "pagesize", "pagesize", "")
+                    locNode = xmldoc.CreateNode(XmlNodeType.Element, "loc", "loc", "")
+                    titleNode = xmldoc.CreateNode(XmlNodeType.Element, "title", "title", "")
+                    boldNode = xmldoc.CreateNode(XmlNodeType.Element, "bold", "bold", "")
+                    italicNode = xmldoc.CreateNode(XmlNodeType.Element, "italic", "italic", "")
+                    heading1Node = xmldoc.CreateNode(XmlNodeType.Element, "H1", "H1", "")
+                    heading2Node = xmldoc.CreateNode(XmlNodeType.Element, "H2", "H2", "")
+                    heading3Node = xmldoc.CreateNode(XmlNodeType.Element, "H3", "H3", "")
+                    heading4Node = xmldoc.CreateNode(XmlNodeType.Element, "H4", "H4", "")
+                    heading5Node = xmldoc.CreateNode(XmlNodeType.Element, "H5", "H5", "")
+                    heading6Node = xmldoc.CreateNode(XmlNodeType.Element, "H6", "H6", "")
+                    otherNode = xmldoc.CreateNode(XmlNodeType.Element, "other", "other", "")
+                    pageSizeNode = xmldoc.CreateNode(XmlNodeType.Element, "pagesize", "pagesize", "")
 
                     pagekey = tagcount.keyword
-                    childNode1.InnerText = objurl.Url
-                    childNodeTitle.InnerText = tagcount.title
-                    childNode2.InnerText = tagcount.bold
-                    childNode9.InnerText = tagcount.italic
-                    childNode3.InnerText = tagcount.h1
-                    childNode4.InnerText = tagcount.h2
-                    childNode5.InnerText = tagcount.h3
-                    childNode6.InnerText = tagcount.h4
-                    childNode7.InnerText = tagcount.h5
-                    childNode8.InnerText = tagcount.h6
-                    childNode10.InnerText = tagcount.other
-                    childNode11.InnerText = objurl.Size
+                    locNode.InnerText = objurl.Url
+                    titleNode.InnerText = tagcount.title
+                    boldNode.InnerText = tagcount.bold
+                    italicNode.InnerText = tagcount.italic
+                    heading1Node.InnerText = tagcount.h1
+                    heading2Node.InnerText = tagcount.h2
+                    heading3Node.InnerText = tagcount.h3
+                    heading4Node.InnerText = tagcount.h4
+                    heading5Node.InnerText = tagcount.h5
+                    heading6Node.InnerText = tagcount.h6
+                    otherNode.InnerText = tagcount.other
+                    pageSizeNode.InnerText = objurl.Size
 
-                    mainNode.AppendChild(childNode1)
-                    mainNode.AppendChild(childNodeTitle)
-                    mainNode.AppendChild(childNode2)
-                    mainNode.AppendChild(childNode9)
-                    mainNode.AppendChild(childNode3)
-                    mainNode.AppendChild(childNode4)
-                    mainNode.AppendChild(childNode5)
-                    mainNode.AppendChild(childNode6)
-                    mainNode.AppendChild(childNode7)
-                    mainNode.AppendChild(childNode8)
-                    mainNode.AppendChild(childNode10)
-                    mainNode.AppendChild(childNode11)
+                    mainNode.AppendChild(locNode)
+                    mainNode.AppendChild(titleNode)
+                    mainNode.AppendChild(boldNode)
+                    mainNode.AppendChild(italicNode)
+                    mainNode.AppendChild(heading1Node)
+                    mainNode.AppendChild(heading2Node)
+                    mainNode.AppendChild(heading3Node)
+                    mainNode.AppendChild(heading4Node)
+                    mainNode.AppendChild(heading5Node)
+                    mainNode.AppendChild(heading6Node)
+                    mainNode.AppendChild(otherNode)
+                    mainNode.AppendChild(pageSizeNode)
 
-                    Dim root1 As XmlNode = findKeywordNode(xmldoc, pagekey)
-                    If Not root1 Is Nothing Then
-                        root1.AppendChild(mainNode)
+                    Dim keywordNode As XmlNode = findKeywordNode(xmldoc, pagekey)
+                    If Not keywordNode Is Nothing Then
+                        keywordNode.AppendChild(mainNode)
                         ' Appending an element that is already in the tree moves it to the end of
                         ' root instead of copying it.
-                        xmlNode.AppendChild(root1)
+                        xmlNode.AppendChild(keywordNode)
                     Else
                         Dim firstlevel As XmlNode = xmldoc.CreateNode(XmlNodeType.Element, "keyword", "keyword", "")
                         Dim pageattribute As XmlAttribute = xmldoc.CreateAttribute("key")
@@ -1081,37 +1081,37 @@ Public Class resumeCrawler
             xmldoc.XmlResolver = Nothing
             xmldoc.Load(configfilelocation & "\keysearch.xml")
             xmlRoot = xmldoc.DocumentElement
-            Dim xmlnode As XmlNode
-            Dim xmlnode1 As XmlNode
-            Dim xmlnode2 As XmlNode
-            Dim xmlnode3 As XmlNode
-            Dim xmlnode4 As XmlNode
+            Dim keyNode As XmlNode
+            Dim titleNode As XmlNode
+            Dim descriptionNode As XmlNode
+            Dim urlNode As XmlNode
+            Dim sizeNode As XmlNode
 
-            xmlnode = xmldoc.CreateNode(XmlNodeType.Element, "key", "key", "")
-            xmlnode1 = xmldoc.CreateNode(XmlNodeType.Element, "title", "title", "")
-            xmlnode2 = xmldoc.CreateNode(XmlNodeType.Element, "description", "description", "")
-            xmlnode3 = xmldoc.CreateNode(XmlNodeType.Element, "url", "url", "")
-            xmlnode4 = xmldoc.CreateNode(XmlNodeType.Element, "size", "size", "")
+            keyNode = xmldoc.CreateNode(XmlNodeType.Element, "key", "key", "")
+            titleNode = xmldoc.CreateNode(XmlNodeType.Element, "title", "title", "")
+            descriptionNode = xmldoc.CreateNode(XmlNodeType.Element, "description", "description", "")
+            urlNode = xmldoc.CreateNode(XmlNodeType.Element, "url", "url", "")
+            sizeNode = xmldoc.CreateNode(XmlNodeType.Element, "size", "size", "")
 
-            xmlnode1.InnerText = pagetitle
-            xmlnode2.InnerText = desc
-            xmlnode3.InnerText = link
-            xmlnode4.InnerText = pagesize
+            titleNode.InnerText = pagetitle
+            descriptionNode.InnerText = desc
+            urlNode.InnerText = link
+            sizeNode.InnerText = pagesize
 
-            xmlnode.AppendChild(xmlnode1)
-            xmlnode.AppendChild(xmlnode2)
-            xmlnode.AppendChild(xmlnode3)
-            xmlnode.AppendChild(xmlnode4)
-            Dim root1 As XmlNode = findKeywordNode(xmldoc, key)
-            If Not root1 Is Nothing Then
-                root1.AppendChild(xmlnode)
-                xmlRoot.AppendChild(root1)
+            keyNode.AppendChild(titleNode)
+            keyNode.AppendChild(descriptionNode)
+            keyNode.AppendChild(urlNode)
+            keyNode.AppendChild(sizeNode)
+            Dim keywordNode As XmlNode = findKeywordNode(xmldoc, key)
+            If Not keywordNode Is Nothing Then
+                keywordNode.AppendChild(keyNode)
+                xmlRoot.AppendChild(keywordNode)
             Else
                 Dim firstlevel As XmlNode = xmldoc.CreateNode(XmlNodeType.Element, "keyword", "keyword", "")
                 Dim linkAttribute As XmlAttribute = xmldoc.CreateAttribute("key")
                 linkAttribute.Value = key
                 firstlevel.Attributes.Append(linkAttribute)
-                firstlevel.AppendChild(xmlnode)
+                firstlevel.AppendChild(keyNode)
                 xmlRoot.AppendChild(firstlevel)
             End If
 
@@ -1135,7 +1135,6 @@ Public Class resumeCrawler
                 statusdoc.XmlResolver = Nothing
                 statusdoc.Load(Application.StartupPath & "\statusxml.xml")
                 statusRoot = statusdoc.DocumentElement
-                Dim bool As Boolean = False
 
                 If statusRoot.HasChildNodes Then
                     Dim child As XmlNode = Nothing
@@ -1185,47 +1184,47 @@ Public Class resumeCrawler
     ''' </summary>
     Private Sub finishedJob()
         Try
-            Dim statusdoc As New XmlDocument()
+            Dim jobsdoc As New XmlDocument()
             Dim xmlRoot As XmlNode
             Dim urlnode As XmlNode
-            Dim child4 As XmlNode
-            Dim child1 As XmlNode
-            Dim child3 As XmlNode
-            Dim child2 As XmlNode
-            Dim child5 As XmlNode
+            Dim startinglinkNode As XmlNode
+            Dim folderNode As XmlNode
+            Dim creationdateNode As XmlNode
+            Dim totallinksNode As XmlNode
+            Dim startingUriNode As XmlNode
             If File.Exists(Application.StartupPath & "\finishedjobs.xml") Then
-                statusdoc.XmlResolver = Nothing
-                statusdoc.Load(Application.StartupPath & "\finishedjobs.xml")
-                xmlRoot = statusdoc.DocumentElement
+                jobsdoc.XmlResolver = Nothing
+                jobsdoc.Load(Application.StartupPath & "\finishedjobs.xml")
+                xmlRoot = jobsdoc.DocumentElement
             Else
-                Dim statusnode As XmlNode
-                statusnode = statusdoc.CreateXmlDeclaration("1.0", "", "")
-                statusdoc.AppendChild(statusnode)
-                xmlRoot = statusdoc.CreateNode(XmlNodeType.Element, "root", "root", "")
+                Dim declarationNode As XmlNode
+                declarationNode = jobsdoc.CreateXmlDeclaration("1.0", "", "")
+                jobsdoc.AppendChild(declarationNode)
+                xmlRoot = jobsdoc.CreateNode(XmlNodeType.Element, "root", "root", "")
             End If
-            urlnode = statusdoc.CreateNode(XmlNodeType.Element, "url", "url", "")
+            urlnode = jobsdoc.CreateNode(XmlNodeType.Element, "url", "url", "")
 
-            child4 = statusdoc.CreateNode(XmlNodeType.Element, "startinglink", "startinglink", "")
-            child1 = statusdoc.CreateNode(XmlNodeType.Element, "folderpath", "folderpath", "")
-            child3 = statusdoc.CreateNode(XmlNodeType.Element, "creationdate", "creationdate", "")
-            child2 = statusdoc.CreateNode(XmlNodeType.Element, "totallinks", "totallinks", "")
-            child5 = statusdoc.CreateNode(XmlNodeType.Element, "startingUri", "startingUri", "")
+            startinglinkNode = jobsdoc.CreateNode(XmlNodeType.Element, "startinglink", "startinglink", "")
+            folderNode = jobsdoc.CreateNode(XmlNodeType.Element, "folderpath", "folderpath", "")
+            creationdateNode = jobsdoc.CreateNode(XmlNodeType.Element, "creationdate", "creationdate", "")
+            totallinksNode = jobsdoc.CreateNode(XmlNodeType.Element, "totallinks", "totallinks", "")
+            startingUriNode = jobsdoc.CreateNode(XmlNodeType.Element, "startingUri", "startingUri", "")
 
-            child4.InnerText() = projecttitle
-            child1.InnerText() = configfilelocation
-            child3.InnerText = DateTime.Now.ToString()
-            child2.InnerText() = currentLink.ToString()
-            child5.InnerText() = baseUri
+            startinglinkNode.InnerText() = projecttitle
+            folderNode.InnerText() = configfilelocation
+            creationdateNode.InnerText = DateTime.Now.ToString()
+            totallinksNode.InnerText() = currentLink.ToString()
+            startingUriNode.InnerText() = baseUri
 
-            urlnode.AppendChild(child4)
-            urlnode.AppendChild(child1)
-            urlnode.AppendChild(child3)
-            urlnode.AppendChild(child2)
-            urlnode.AppendChild(child5)
+            urlnode.AppendChild(startinglinkNode)
+            urlnode.AppendChild(folderNode)
+            urlnode.AppendChild(creationdateNode)
+            urlnode.AppendChild(totallinksNode)
+            urlnode.AppendChild(startingUriNode)
             xmlRoot.AppendChild(urlnode)
-            statusdoc.AppendChild(xmlRoot)
-            statusdoc.Save(Application.StartupPath & "\finishedjobs.xml")
-            statusdoc = Nothing
+            jobsdoc.AppendChild(xmlRoot)
+            jobsdoc.Save(Application.StartupPath & "\finishedjobs.xml")
+            jobsdoc = Nothing
         Catch ex As Exception
             log.write(ex.Message, configfilelocation)
         End Try
@@ -1288,14 +1287,14 @@ Public Class resumeCrawler
         Try
             If isftpupload Then
                 If File.Exists(configfilelocation & "\sitemap.xml") Then
-                    Dim obU As New FtpClient
-                    obU.uploadF(strhost.Trim(), configfilelocation & "\sitemap.xml", struser.Trim(), strpassword.Trim())
-                    obU = Nothing
+                    Dim ftp As New FtpClient
+                    ftp.uploadF(strhost.Trim(), configfilelocation & "\sitemap.xml", struser.Trim(), strpassword.Trim())
+                    ftp = Nothing
                 End If
                 If File.Exists(configfilelocation & "\sitemap.html") Then
-                    Dim obU As New FtpClient
-                    obU.uploadF(strhost.Trim(), configfilelocation & "\sitemap.html", struser.Trim(), strpassword.Trim())
-                    obU = Nothing
+                    Dim ftp As New FtpClient
+                    ftp.uploadF(strhost.Trim(), configfilelocation & "\sitemap.html", struser.Trim(), strpassword.Trim())
+                    ftp = Nothing
                 End If
             End If
         Catch ex As Exception
