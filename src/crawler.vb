@@ -92,8 +92,7 @@ Public Class crawler
 
         'Split and fill the Hashtable
         If (Not unwantedLinks Is Nothing) AndAlso unwantedLinks.Trim.Length > 0 Then
-            Dim paths As String = unwantedLinks
-            For Each path As String In paths.Split(","c)
+            For Each path As String In unwantedLinks.Split(","c)
                 If path.Trim.Length > 0 Then
                     Try
                         hstblUnwantedLink.Add(path.Trim, path.Trim)
@@ -104,8 +103,7 @@ Public Class crawler
         End If
 
         If (Not unwantedLinkExt Is Nothing) AndAlso unwantedLinkExt.Trim.Length > 0 Then
-            Dim paths As String = unwantedLinkExt
-            For Each path As String In paths.Split(","c)
+            For Each path As String In unwantedLinkExt.Split(","c)
                 If path.Trim.Length > 0 Then
                     Try
                         hstblUnwantedLinkExt.Add(path.Trim, path.Trim)
@@ -697,15 +695,13 @@ Public Class crawler
                 xml.Load(Application.StartupPath & "\statusxml.xml")
                 root = xml.DocumentElement()
             End If
-            ' projectFound stays True when no entry matched, and True means a new entry is
-            ' appended.
-            Dim projectFound As Boolean = True
+            Dim isNewEntry As Boolean = True
             If root.HasChildNodes Then
                 Dim node As XmlNode
                 For Each node In root.ChildNodes
                     If node.HasChildNodes Then
                         If projecttitle = node.Item("startinglink").InnerText Then
-                            projectFound = False
+                            isNewEntry = False
                             node.Item("folderpath").InnerText = configfilelocation
                             node.Item("unprocessedlink").InnerText = processedlink
                             node.Item("status").InnerText = statusText
@@ -718,7 +714,7 @@ Public Class crawler
                 Next
             End If
 
-            If projectFound Then
+            If isNewEntry Then
                 Dim urlNode As XmlNode = xml.CreateNode(XmlNodeType.Element, "url", "url", "")
                 Dim startinglinkNode As XmlNode = xml.CreateNode(XmlNodeType.Element, "startinglink", "startinglink", "")
                 Dim folderNode As XmlNode = xml.CreateNode(XmlNodeType.Element, "folderpath", "folderpath", "")
@@ -916,20 +912,20 @@ Public Class crawler
                     node.AppendChild(pageSizeNode)
 
 
-                    Dim node2 As XmlNode = findKeywordNode(root, strkey)
-                    If Not node2 Is Nothing Then
-                        node2.AppendChild(node)
+                    Dim keywordNode As XmlNode = findKeywordNode(root, strkey)
+                    If Not keywordNode Is Nothing Then
+                        keywordNode.AppendChild(node)
 
                         ' Appending an existing child moves it to the end, so the keyword updated
                         ' most recently is last in the file.
-                        root.AppendChild(node2)
+                        root.AppendChild(keywordNode)
                     Else
-                        Dim node1 As XmlNode = xml.CreateNode(XmlNodeType.Element, "keyword", "keyword", "")
+                        Dim newKeywordNode As XmlNode = xml.CreateNode(XmlNodeType.Element, "keyword", "keyword", "")
                         Dim attKey As XmlAttribute = xml.CreateAttribute("key")
                         attKey.Value = strkey
-                        node1.Attributes.Append(attKey)
-                        node1.AppendChild(node)
-                        root.AppendChild(node1)
+                        newKeywordNode.Attributes.Append(attKey)
+                        newKeywordNode.AppendChild(node)
+                        root.AppendChild(newKeywordNode)
                     End If
 
                 Next
@@ -1002,18 +998,18 @@ Public Class crawler
             node.AppendChild(sizeNode)
 
 
-            Dim node2 As XmlNode = findKeywordNode(root, key)
-            If Not node2 Is Nothing Then
-                node2.AppendChild(node)
+            Dim keywordNode As XmlNode = findKeywordNode(root, key)
+            If Not keywordNode Is Nothing Then
+                keywordNode.AppendChild(node)
 
-                root.AppendChild(node2)
+                root.AppendChild(keywordNode)
             Else
-                Dim node1 As XmlNode = xml.CreateNode(XmlNodeType.Element, "keyword", "keyword", "")
+                Dim newKeywordNode As XmlNode = xml.CreateNode(XmlNodeType.Element, "keyword", "keyword", "")
                 Dim attKey As XmlAttribute = xml.CreateAttribute("key")
                 attKey.Value = key
-                node1.Attributes.Append(attKey)
-                node1.AppendChild(node)
-                root.AppendChild(node1)
+                newKeywordNode.Attributes.Append(attKey)
+                newKeywordNode.AppendChild(node)
+                root.AppendChild(newKeywordNode)
             End If
 
             xml.AppendChild(root)
@@ -1033,7 +1029,6 @@ Public Class crawler
                 xml.Load(Application.StartupPath & "\statusxml.xml")
                 Dim root As XmlNode
                 root = xml.DocumentElement()
-                Dim projectfound As Boolean = False
                 If root.HasChildNodes Then
                     Dim node As XmlNode = Nothing
                     For Each node In root.ChildNodes
@@ -1174,9 +1169,8 @@ Public Class crawler
         End Try
     End Sub
 
-    Sub hh()
+    Sub writeSampleHtmlSitemap()
         Try
-            Dim strHtml As String = ""
             Dim xml As New XmlDocument
             Dim rootNode As XmlNode
             If Not File.Exists(Application.StartupPath & "\myfile.html") Then

@@ -100,7 +100,6 @@ Public Class oldcrawler
         Me.totalLinksToCrawl = totallink
 
         Dim str, strext As String
-        Dim ex, exExt As Exception
 
         ' A Nothing or blank list leaves the table empty. Blank items between commas are skipped.
         If Not unwantedLinks Is Nothing Then
@@ -111,7 +110,7 @@ Public Class oldcrawler
                             ' Hashtable.Add throws on a duplicate key, and the empty Catch
                             ' swallows it, so a repeated entry counts once.
                             hstblUnwantedLink.Add(str.Trim, str.Trim)
-                        Catch ex
+                        Catch ex As Exception
                         End Try
                     End If
                 Next
@@ -123,7 +122,7 @@ Public Class oldcrawler
                     If strext.Trim.Length > 0 Then
                         Try
                             hstblUnwantedLinkExt.Add(strext.Trim, strext.Trim)
-                        Catch exExt
+                        Catch ex As Exception
                         End Try
                     End If
                 Next
@@ -635,24 +634,24 @@ Public Class oldcrawler
     ''' host is not fetched.
     ''' </summary>
     Private Function check(ByVal uri As Uri) As Boolean
-        Dim val As Boolean = False
+        Dim blnResult As Boolean = False
         Try
             If Not hstblUnwantedLinkExt Is Nothing AndAlso hstblUnwantedLinkExt.Count > 0 Then
                 For Each item In hstblUnwantedLinkExt.Keys
                     If uri.ToString.EndsWith(item.ToString) Then
-                        val = True
+                        blnResult = True
                         Exit For
 
                     End If
                 Next
             End If
             If uri.Host <> startingUri.Host Then
-                val = True
+                blnResult = True
             End If
         Catch ex As Exception
             log.write(ex.Message, configfilelocation)
         End Try
-        Return val
+        Return blnResult
 
     End Function
 
@@ -673,19 +672,19 @@ Public Class oldcrawler
     ''' logged and False is returned, so the link is kept.
     ''' </summary>
     Public Function chkUnwantedUri(ByVal link As String) As Boolean
-        Dim obj As Uri
-        Dim val As String
+        Dim linkUri As Uri
+        Dim path As String
         Try
 
-            obj = New Uri(link)
+            linkUri = New Uri(link)
 
-            If startingUri.Host <> obj.Host AndAlso Not includeExternal Then
+            If startingUri.Host <> linkUri.Host AndAlso Not includeExternal Then
                 Return True
             End If
 
             If Not hstblUnwantedLink Is Nothing AndAlso hstblUnwantedLink.Count > 0 Then
-                For Each val In hstblUnwantedLink.Keys
-                    If link.IndexOf(val) > -1 Then
+                For Each path In hstblUnwantedLink.Keys
+                    If link.IndexOf(path) > -1 Then
 
                         Return True
                     End If
@@ -719,17 +718,17 @@ Public Class oldcrawler
                 xmlDoc.Load(Application.StartupPath & "\statusxml.xml")
                 rootelement = xmlDoc.DocumentElement
             End If
-            Dim y As Boolean = True
+            Dim isNewEntry As Boolean = True
             If rootelement.HasChildNodes Then
-                For Each x As XmlNode In rootelement.ChildNodes
-                    If x.HasChildNodes Then
-                        If projecttitle = x("startinglink").InnerText Then
-                            y = False
-                            x("folderpath").InnerText = configfilelocation
-                            x("unprocessedlink").InnerText = processedlink
-                            x("status").InnerText = statusText
-                            x("linknumber").InnerText = linknum
-                            x("totallinks").InnerText = linkList.Count
+                For Each node As XmlNode In rootelement.ChildNodes
+                    If node.HasChildNodes Then
+                        If projecttitle = node("startinglink").InnerText Then
+                            isNewEntry = False
+                            node("folderpath").InnerText = configfilelocation
+                            node("unprocessedlink").InnerText = processedlink
+                            node("status").InnerText = statusText
+                            node("linknumber").InnerText = linknum
+                            node("totallinks").InnerText = linkList.Count
                         End If
 
                     End If
@@ -738,7 +737,7 @@ Public Class oldcrawler
                 Next
             End If
 
-            If y Then
+            If isNewEntry Then
                 Dim childElement1 As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "url", "url", "")
                 Dim urlChildNode As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "startinglink", "startinglink", "")
                 Dim folderChildNode As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "folderpath", "folderpath", "")
@@ -1044,7 +1043,6 @@ Public Class oldcrawler
             If System.IO.File.Exists(Application.StartupPath & "\statusxml.xml") Then
                 xmlDoc.Load(Application.StartupPath & "\statusxml.xml")
                 Dim rootElement As Xml.XmlNode = xmlDoc.DocumentElement
-                Dim result As Boolean = False
                 If rootElement.HasChildNodes Then
                     Dim urlNode As Xml.XmlNode = Nothing
                     For Each urlNode In rootElement.ChildNodes
@@ -1201,11 +1199,10 @@ Public Class oldcrawler
         End Try
     End Sub
 
-    Public Sub hh()
+    Public Sub writeSampleHtmlSitemap()
         Try
 
 
-            Dim content As String = ""
             Dim xmlDoc As New Xml.XmlDocument
             Dim rootElement As Xml.XmlNode
             If Not System.IO.File.Exists(Application.StartupPath & "\myfile.html") Then
