@@ -155,19 +155,19 @@ Public Class ExportForm
                     File.Delete(txtdestination.Text & "\urllist.txt")
                     ' FileMode.Create truncates or creates the file. StreamWriter over a stream
                     ' writes UTF-8 without a byte order mark.
-                    Dim twt As New StreamWriter(File.Open(txtdestination.Text & "\urllist.txt", FileMode.Create))
-                    twt.Write(data)
-                    twt.Close()
-                    twt.Dispose()
-                    twt = Nothing
+                    Dim writer As New StreamWriter(File.Open(txtdestination.Text & "\urllist.txt", FileMode.Create))
+                    writer.Write(data)
+                    writer.Close()
+                    writer.Dispose()
+                    writer = Nothing
                     MessageBox.Show(Me, "Successfully Exported", prjtitle)
                 End If
             Else
-                Dim twt As New StreamWriter(File.Open(txtdestination.Text & "\urllist.txt", FileMode.Create))
-                twt.Write(data)
-                twt.Close()
-                twt.Dispose()
-                twt = Nothing
+                Dim writer As New StreamWriter(File.Open(txtdestination.Text & "\urllist.txt", FileMode.Create))
+                writer.Write(data)
+                writer.Close()
+                writer.Dispose()
+                writer = Nothing
                 MessageBox.Show(Me, "Successfully Exported", prjtitle)
             End If
         Catch ex As Exception
@@ -205,19 +205,19 @@ Public Class ExportForm
                                          MessageBoxDefaultButton.Button2)
                 If result = DialogResult.Yes Then
                     File.Delete(txtdestination.Text & "\urllist.html")
-                    Dim twt As New StreamWriter(File.Open(txtdestination.Text & "\urllist.html", FileMode.Create))
-                    twt.Write(data)
-                    twt.Close()
-                    twt.Dispose()
-                    twt = Nothing
+                    Dim writer As New StreamWriter(File.Open(txtdestination.Text & "\urllist.html", FileMode.Create))
+                    writer.Write(data)
+                    writer.Close()
+                    writer.Dispose()
+                    writer = Nothing
                     MessageBox.Show(Me, "Successfully Exported", prjtitle)
                 End If
             Else
-                Dim twt As New StreamWriter(File.Open(txtdestination.Text & "\urllist.html", FileMode.Create))
-                twt.Write(data)
-                twt.Close()
-                twt.Dispose()
-                twt = Nothing
+                Dim writer As New StreamWriter(File.Open(txtdestination.Text & "\urllist.html", FileMode.Create))
+                writer.Write(data)
+                writer.Close()
+                writer.Dispose()
+                writer = Nothing
                 MessageBox.Show(Me, "Successfully Exported", prjtitle)
             End If
         Catch ex As Exception

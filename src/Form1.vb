@@ -5,7 +5,7 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class Form1
 
-    Dim o As Integer = 0
+    Dim occurrences As Integer = 0
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -101,9 +101,9 @@ Public Class Form1
             ' and is not stored in htmlTags.
             Html = StripHtml(Html)
             check(0, keyword, Html)
-            Console.Write(" o=  " & o & "   ")
+            Console.Write(" o=  " & occurrences & "   ")
             ' Must be reset here because check adds to the field rather than returning a count.
-            o = 0
+            occurrences = 0
             matches = Nothing
         Catch ex As Exception
             Console.WriteLine("Inside record tags " & ex.Message & "     " & ex.StackTrace)
@@ -122,7 +122,7 @@ Public Class Form1
             i = source.IndexOf(keyword, i)
             While i > -1
 
-                o += 1
+                occurrences += 1
                 i = source.IndexOf(keyword, i + 1)
             End While
         Catch ex As Exception

@@ -13,7 +13,7 @@ Public Class IgnoreSite
     Dim url As String
     Dim old As String
 
-    Public ReadOnly Property a() As String
+    Public ReadOnly Property SiteUrl() As String
         Get
             Return url
         End Get
@@ -31,7 +31,7 @@ Public Class IgnoreSite
             MessageBox.Show("Enter url of the site you want to ignore")
             Exit Sub
         End If
-        ' Only reached for non-blank input; a returns this text, untrimmed.
+        ' Only reached for non-blank input; SiteUrl returns this text, untrimmed.
         url = txtSite.Text
         Me.Close()
     End Sub

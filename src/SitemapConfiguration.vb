@@ -102,8 +102,8 @@ Public Class SitemapConfiguration
     Private Sub btnAddIgnore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddIgnore.Click
         Dim dlg As New IgnoreSite
         dlg.Tag = "New"
-        If dlg.ShowDialog(Me) = DialogResult.OK AndAlso dlg.a <> "" AndAlso Not lstIgnoreLinks.Items.Contains(dlg.a) Then
-            lstIgnoreLinks.Items.Add(dlg.a)
+        If dlg.ShowDialog(Me) = DialogResult.OK AndAlso dlg.SiteUrl <> "" AndAlso Not lstIgnoreLinks.Items.Contains(dlg.SiteUrl) Then
+            lstIgnoreLinks.Items.Add(dlg.SiteUrl)
         End If
     End Sub
 
@@ -111,8 +111,8 @@ Public Class SitemapConfiguration
         If lstIgnoreLinks.SelectedIndex > -1 Then
             Dim dlg As New IgnoreSite
             dlg.Tag = "Edit;" & lstIgnoreLinks.SelectedItem
-            If dlg.ShowDialog(Me) = DialogResult.OK AndAlso dlg.a <> "" Then
-                lstIgnoreLinks.Items(lstIgnoreLinks.SelectedIndex) = dlg.a
+            If dlg.ShowDialog(Me) = DialogResult.OK AndAlso dlg.SiteUrl <> "" Then
+                lstIgnoreLinks.Items(lstIgnoreLinks.SelectedIndex) = dlg.SiteUrl
             End If
         End If
     End Sub

@@ -110,8 +110,8 @@ Public Class generalSettings
             Dim xmlDoc As New Xml.XmlDocument
             ' An empty encoding and standalone value leave those attributes out of the
             ' declaration.
-            Dim xmlDelcare As Xml.XmlNode = xmlDoc.CreateXmlDeclaration("1.0", "", "")
-            xmlDoc.AppendChild(xmlDelcare)
+            Dim xmlDeclaration As Xml.XmlNode = xmlDoc.CreateXmlDeclaration("1.0", "", "")
+            xmlDoc.AppendChild(xmlDeclaration)
 
             Dim rootNode As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "root", "root", "")
             Dim lastmodNode As Xml.XmlNode = xmlDoc.CreateNode(Xml.XmlNodeType.Element, "lastmod", "lastmod", "")
@@ -191,12 +191,12 @@ Public Class generalSettings
                 Dim xmlDoc As New Xml.XmlDocument
                 xmlDoc.Load(configFileLocation & "\defaultSitemapSettings.xml")
                 Dim xmlNode As Xml.XmlNode = xmlDoc.DocumentElement
-                Dim ldDate As String = xmlNode.Item("lastmod").InnerText
+                Dim lastmod As String = xmlNode.Item("lastmod").InnerText
 
                 Dim lastmodArray As String()
                 ' This expects exactly three numeric parts. Any other shape throws, and the
                 ' remaining fields keep their defaults.
-                lastmodArray = ldDate.Split("-")
+                lastmodArray = lastmod.Split("-")
 
                 Dim strYear As Integer = lastmodArray(0)
                 Dim strMonth As Integer = lastmodArray(1)

@@ -17,19 +17,19 @@ Public Class log
             If System.IO.File.Exists(logFileLocation & "\Log\errorLog.txt") = False Then
                 File.Create(logFileLocation & "\Log\errorLog.txt").Close()
             End If
-            Dim tex As StreamReader = New StreamReader(logFileLocation & "\Log\errorLog.txt")
-            Dim y As String = tex.ReadToEnd()
-            tex.Close()
-            tex = Nothing
+            Dim reader As StreamReader = New StreamReader(logFileLocation & "\Log\errorLog.txt")
+            Dim content As String = reader.ReadToEnd()
+            reader.Close()
+            reader = Nothing
             ' Line break only between entries, so the first entry has none.
-            If (y <> "") Then
-                y = y & vbCrLf
+            If (content <> "") Then
+                content = content & vbCrLf
             End If
-            y = y & exception & " ; " & System.DateTime.Now.ToString()
-            Dim s As StreamWriter = New StreamWriter(logFileLocation & "\Log\errorLog.txt")
-            s.Write(y)
-            s.Close()
-            s = Nothing
+            content = content & exception & " ; " & System.DateTime.Now.ToString()
+            Dim writer As StreamWriter = New StreamWriter(logFileLocation & "\Log\errorLog.txt")
+            writer.Write(content)
+            writer.Close()
+            writer = Nothing
         Catch ex As Exception
             'Fail Silently
         End Try
