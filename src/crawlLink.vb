@@ -129,8 +129,6 @@ Public Class crawlLink
     Public Function Download(ByVal requestUri As String) As String
         Try
 
-            'Declare variables
-            Dim pass As Boolean = False
             ' Nothing of an earlier call's response carries over to this address.
             All = String.Empty
             MimeType = String.Empty
@@ -162,18 +160,18 @@ Public Class crawlLink
                 m_contentType = webresponse.ContentType
                 ' A header like "text/html; charset=utf-8" splits into "text/html" and "
                 ' charset=utf-8".
-                Dim [ctype] As String() = m_contentType.Split(";"c)
+                Dim contentTypeParts As String() = m_contentType.Split(";"c)
 
                 ' MimeType and Encoding were emptied above, so they come from this response.
-                If MimeType = String.Empty And [ctype].Length >= 1 Then
-                    MimeType = [ctype](0)
+                If MimeType = String.Empty And contentTypeParts.Length >= 1 Then
+                    MimeType = contentTypeParts(0)
                 End If
 
-                If Encoding = String.Empty And [ctype].Length >= 2 Then
-                    Dim I As Int32 = [ctype](1).IndexOf("charset")
+                If Encoding = String.Empty And contentTypeParts.Length >= 2 Then
+                    Dim I As Int32 = contentTypeParts(1).IndexOf("charset")
                     ' The 8 skips "charset=". For " charset=utf-8" the index is 1, so the
                     ' substring starts at 9 with length 14 - 1 - 8 = 5, giving "utf-8".
-                    If I > -1 Then Encoding = [ctype](1).Substring(I + 8, [ctype](1).Length - I - 8)
+                    If I > -1 Then Encoding = contentTypeParts(1).Substring(I + 8, contentTypeParts(1).Length - I - 8)
                 End If
 
                 ' Style sheets are never read into the result.
@@ -196,7 +194,6 @@ Public Class crawlLink
 
                         All = sr.ReadToEnd()
                         sr.Close()
-                        pass = True
                     End If
                 End If
             End If
@@ -378,20 +375,20 @@ Public Class crawlLink
     ''' the bracket. For "Home" with "seo" and "web" found, the result is "Home(seo,web)".
     ''' </summary>
     Private Function addToTitle(ByVal title As String, ByVal source As String) As String
-        Dim counter As String = ""
+        Dim foundKeys As String = ""
         For Each skey As String In keyword
             If source.ToLower.IndexOf(skey.ToLower) > -1 Then
-                If counter = "" Then
-                    counter = counter & skey
+                If foundKeys = "" Then
+                    foundKeys = foundKeys & skey
                 Else
-                    counter = counter & "," & skey
+                    foundKeys = foundKeys & "," & skey
                 End If
             End If
         Next
-        If counter <> "" Then
-            counter = "(" & counter & ")"
+        If foundKeys <> "" Then
+            foundKeys = "(" & foundKeys & ")"
         End If
-        title = title & counter
+        title = title & foundKeys
         Return title
     End Function
 
@@ -552,8 +549,7 @@ Public Class crawlLink
             ' are not counted.
             Html = StripHtml(Html)
 
-            Dim i_startIndex As Integer = 0
-            check(i_startIndex, keyword, Html)
+            check(0, keyword, Html)
             ' other is a field shared across keywords and must be reset after each read.
             recdTag.other = other
             other = 0

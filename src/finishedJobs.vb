@@ -152,7 +152,7 @@ Public Class finishedJobs
     Private Sub removeRecord(ByVal rowIndex As Integer)
         Try
             Dim row As DataGridViewRow = dgridFinishedJobs.Rows(rowIndex)
-            Dim welcome As String = row.Cells(0).Value.ToString()
+            Dim title As String = row.Cells(0).Value.ToString()
             Dim doc As New XmlDocument
             If File.Exists(Application.StartupPath & "\finishedjobs.xml") Then
                 doc.Load(Application.StartupPath & "\finishedjobs.xml")
@@ -160,9 +160,7 @@ Public Class finishedJobs
                 If element.HasChildNodes Then
                     For Each node As XmlNode In element.ChildNodes
                         If node.HasChildNodes Then
-                            Dim found As Boolean = False
-                            If welcome = node("startinglink").InnerText Then
-                                found = True
+                            If title = node("startinglink").InnerText Then
                                 element.RemoveChild(node)
                             End If
                         End If

@@ -80,7 +80,6 @@ Public Class viewReports
     Private Sub createSearchPage()
         Dim data As String
         Dim xmlDoc As XmlDocument
-        Dim xmlCurrent As XmlNode
         Dim child As XmlNode
         Dim xmlNode As XmlNode
         Dim sSize As String
@@ -90,7 +89,6 @@ Public Class viewReports
             ' With no resolver, Load does not fetch external DTDs or entities.
             xmlDoc.XmlResolver = Nothing
             xmlDoc.Load(Globaldata.configFileLocation + "\keysearch.xml")
-            xmlCurrent = xmlDoc.DocumentElement
             child = Nothing
             ' Takes the first keyword element whose key attribute equals the keyword exactly, case
             ' included. Elements without a key attribute are skipped.
@@ -105,8 +103,7 @@ Public Class viewReports
                     If (xmlNode("size").InnerText <> "" And IsNumeric(xmlNode("size").InnerText)) Then
                         ' Turns the size in bytes into kilobytes, rounded by CInt. For example,
                         ' 3072 bytes gives 3.
-                        Dim pSize As Integer = CInt((CDbl(xmlNode("size").InnerText) / 1024))
-                        sSize = pSize.ToString
+                        sSize = CInt((CDbl(xmlNode("size").InnerText) / 1024)).ToString
                     Else
                         sSize = ""
                     End If
@@ -136,7 +133,6 @@ Public Class viewReports
     Private Sub createTagPage()
         Dim data As String
         Dim xmlDoc As XmlDocument
-        Dim xmlCurrent As XmlNode
         Dim child As XmlNode
         Dim xmlNode As XmlNode
         Try
@@ -148,7 +144,6 @@ Public Class viewReports
             xmlDoc = New XmlDocument
             xmlDoc.XmlResolver = Nothing
             xmlDoc.Load(Globaldata.configFileLocation + "\keytag.xml")
-            xmlCurrent = xmlDoc.DocumentElement
             child = Nothing
             ' Takes the first keyword element whose key attribute equals the keyword exactly, case
             ' included. Elements without a key attribute are skipped.
