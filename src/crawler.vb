@@ -135,7 +135,7 @@ Public Class crawler
     Public Delegate Sub enableExitButton()
 
 
-    Private WithEvents linkThread As New crawlLink
+    Private WithEvents linkCrawler As New crawlLink
     Dim printStr As String = String.Empty
     Dim printFlag As Boolean = False
     ''' <summary>
@@ -169,12 +169,12 @@ Public Class crawler
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         linkList.Clear()
 
-        If Not (linkThread Is Nothing) Then
-            linkThread.close()
-            linkThread = Nothing
+        If Not (linkCrawler Is Nothing) Then
+            linkCrawler.close()
+            linkCrawler = Nothing
         End If
         ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
-        ' Its events were let go with linkThread, so the page it was fetching isn't written.
+        ' Its events were let go with linkCrawler, so the page it was fetching isn't written.
         If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         ' Each crawler window that closes releases one count from Globaldata.currentThreadCount.
         Globaldata.currentThreadCount -= 1
@@ -443,22 +443,22 @@ Public Class crawler
             ' Without the HTML sitemap, links are written when found, and nothing finds this one.
             If Not ishtmlsitemap Then saveProcessedLinks(startingUri.ToString)
             linkCount += 1
-            linkThread.SetPageTitle = Me.PageTitle
-            linkThread.SetTotalChars = Me.totalChars
-            linkThread.AddKeywordToPageTitle = Me.useKeysWithTitle
+            linkCrawler.SetPageTitle = Me.PageTitle
+            linkCrawler.SetTotalChars = Me.totalChars
+            linkCrawler.AddKeywordToPageTitle = Me.useKeysWithTitle
             If htmlkeywords.Trim.Length > 0 Then
-                linkThread.Keywords = htmlkeywords.Split(","c)
+                linkCrawler.Keywords = htmlkeywords.Split(","c)
             End If
-            linkThread.createHtmlPage = ishtmlsitemap
-            linkThread.useQueryString = useQuery
-            linkThread.robotsNoFollow = nofollow
-            linkThread.useMetaTags = useMeta
-            linkThread.SetTimeout = timeOut
-            linkThread.SetLogFileLocation = configfilelocation
+            linkCrawler.createHtmlPage = ishtmlsitemap
+            linkCrawler.useQueryString = useQuery
+            linkCrawler.robotsNoFollow = nofollow
+            linkCrawler.useMetaTags = useMeta
+            linkCrawler.SetTimeout = timeOut
+            linkCrawler.SetLogFileLocation = configfilelocation
             If robots Then
                 getRobot()
             End If
-            linkThread.SetUri = baseUri
+            linkCrawler.SetUri = baseUri
 
         Catch ex As Exception
             log.write("Exception inside start2  " + ex.Message, configfilelocation)
@@ -469,7 +469,7 @@ Public Class crawler
     Private Sub getRobot()
         Try
             Dim robotslink As Uri = New Uri(startingUri, "robots.txt")
-            Dim strrobot As String = linkThread.Download(robotslink.ToString)
+            Dim strrobot As String = linkCrawler.Download(robotslink.ToString)
             If (Not (strrobot Is Nothing)) AndAlso (Not (strrobot Is String.Empty)) Then
                 Dim blnrobot As Boolean = False
                 Dim mc As MatchCollection
@@ -507,7 +507,7 @@ Public Class crawler
 
     End Sub
 
-    Private Sub linkThread_errorOccur(ByVal err As System.Exception) Handles linkThread.errorOccur
+    Private Sub linkCrawler_errorOccur(ByVal err As System.Exception) Handles linkCrawler.errorOccur
         log.write(err.Message, configfilelocation)
     End Sub
 
@@ -515,7 +515,7 @@ Public Class crawler
     ''' With the HTML sitemap on, a page is written to sitemap.xml here, when it is fetched.
     ''' Otherwise links are written as they are discovered, in storeLinkToArrayList.
     ''' </summary>
-    Private Sub linkThread_linkExtracted(ByVal objurl As urlClass) Handles linkThread.linkExtracted
+    Private Sub linkCrawler_linkExtracted(ByVal objurl As urlClass) Handles linkCrawler.linkExtracted
         Try
             If ishtmlsitemap Then
                 saveProcessedLinks(linkList(currentLink).ToString)
@@ -540,12 +540,12 @@ Public Class crawler
 
     ''' <summary>
     ''' If the abort flag is set, currentLink is not advanced and no further link is handed to
-    ''' linkThread, so the crawl stops after the current page. Links for which check returns True
+    ''' linkCrawler, so the crawl stops after the current page. Links for which check returns True
     ''' are skipped without being fetched, and written to sitemap.xml here with the HTML sitemap on
     ''' (without it they were written when found). When no links remain, or
     ''' checkLink_Count says Max. links is reached, nothing more is scheduled.
     ''' </summary>
-    Private Sub linkThread_processDone(ByVal result As Integer) Handles linkThread.processDone
+    Private Sub linkCrawler_processDone(ByVal result As Integer) Handles linkCrawler.processDone
         Try
             If flagThreadAborted Then
                 Return
@@ -563,11 +563,11 @@ Public Class crawler
                 End If
             End While
 
-            ' Handing the next address to linkThread keeps the crawl going one page at a time,
+            ' Handing the next address to linkCrawler keeps the crawl going one page at a time,
             ' driven by this event.
             If linkList.Count > currentLink AndAlso Not checkLink_Count() Then
                 linkCount += 1
-                linkThread.SetUri = linkList(currentLink).ToString
+                linkCrawler.SetUri = linkList(currentLink).ToString
                 Return
             End If
         Catch ex As Exception

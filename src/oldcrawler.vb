@@ -66,7 +66,7 @@ Public Class oldcrawler
     ''' <summary>
     ''' Its processDone and linkExtracted events drive the crawl from one link to the next.
     ''' </summary>
-    Dim WithEvents linkThread As New AldaNia.crawlLink
+    Dim WithEvents linkCrawler As New AldaNia.crawlLink
     Private printStr As String = String.Empty
     Private printFlag As Boolean = False
     Private playFlag As Boolean = False
@@ -162,17 +162,17 @@ Public Class oldcrawler
     End Sub
 
     ''' <summary>
-    ''' linkThread is closed and released before currentThreadCount is decremented, and the main
+    ''' linkCrawler is closed and released before currentThreadCount is decremented, and the main
     ''' menus are re-enabled for the next process.
     ''' </summary>
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         linkList.Clear()
-        If Not linkThread Is Nothing Then
-            linkThread.close()
-            linkThread = Nothing
+        If Not linkCrawler Is Nothing Then
+            linkCrawler.close()
+            linkCrawler = Nothing
         End If
         ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
-        ' Its events were let go with linkThread, so the page it was fetching isn't written.
+        ' Its events were let go with linkCrawler, so the page it was fetching isn't written.
         If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
         currentThreadCount -= 1
         enableMenus()
@@ -426,7 +426,7 @@ Public Class oldcrawler
     End Sub
 
     ''' <summary>
-    ''' The start address becomes index 0 of linkList. SetUri is what moves linkThread to a page, as
+    ''' The start address becomes index 0 of linkList. SetUri is what moves linkCrawler to a page, as
     ''' processDone also uses it, so it is assigned last, after every option and the robots
     ''' exclusions are in place.
     ''' </summary>
@@ -438,26 +438,26 @@ Public Class oldcrawler
             ' Without the HTML sitemap, links are written when found, and nothing finds this one.
             If Not ishtmlsitemap Then saveProcessedLinks(startingUri.ToString)
             linkCount += 1
-            linkThread.SetPageTitle = PageTitle
-            linkThread.SetTotalChars = totalChars
-            linkThread.AddKeywordToPageTitle = useKeysWithTitle
+            linkCrawler.SetPageTitle = PageTitle
+            linkCrawler.SetTotalChars = totalChars
+            linkCrawler.AddKeywordToPageTitle = useKeysWithTitle
             If htmlkeywords.Trim.Length > 0 Then
                 ' Keywords are split on commas without trimming, so spaces after commas stay part
                 ' of each keyword.
-                linkThread.Keywords = htmlkeywords.Split(",".ToCharArray)
+                linkCrawler.Keywords = htmlkeywords.Split(",".ToCharArray)
             End If
-            linkThread.createHtmlPage = ishtmlsitemap
-            linkThread.useQueryString = useQuery
-            linkThread.robotsNoFollow = nofollow
-            linkThread.useMetaTags = useMeta
-            linkThread.SetTimeout = timeOut
+            linkCrawler.createHtmlPage = ishtmlsitemap
+            linkCrawler.useQueryString = useQuery
+            linkCrawler.robotsNoFollow = nofollow
+            linkCrawler.useMetaTags = useMeta
+            linkCrawler.SetTimeout = timeOut
 
-            linkThread.SetLogFileLocation = configfilelocation
+            linkCrawler.SetLogFileLocation = configfilelocation
             If robots Then
 
                 getRobot()
             End If
-            linkThread.SetUri = baseUri
+            linkCrawler.SetUri = baseUri
 
         Catch ex As Exception
             log.write("Exception inside start2  " & ex.Message, configfilelocation)
@@ -469,7 +469,7 @@ Public Class oldcrawler
             ' The relative name resolves against the start address's folder, so a start page
             ' inside a subfolder looks for robots.txt in that subfolder.
             Dim robotsUri As Uri = New Uri(startingUri, "robots.txt")
-            Dim robotContent As String = linkThread.Download(robotsUri.ToString)
+            Dim robotContent As String = linkCrawler.Download(robotsUri.ToString)
             If Not robotContent Is Nothing AndAlso robotContent IsNot String.Empty Then
                 Dim m As MatchCollection
                 Dim i As Integer
@@ -514,7 +514,7 @@ Public Class oldcrawler
 
     End Sub
 
-    Private Sub linkThread_errorOccur(ByVal err As System.Exception) Handles linkThread.errorOccur
+    Private Sub linkCrawler_errorOccur(ByVal err As System.Exception) Handles linkCrawler.errorOccur
         log.write(err.Message, configfilelocation)
     End Sub
 
@@ -522,7 +522,7 @@ Public Class oldcrawler
     ''' In HTML mode the current page is written to sitemap.xml here, after it has been fetched.
     ''' Otherwise storeLinkToArrayList writes each link when it is first found.
     ''' </summary>
-    Private Sub linkThread_linkExtracted(ByVal objurl As AldaNia.urlClass) Handles linkThread.linkExtracted
+    Private Sub linkCrawler_linkExtracted(ByVal objurl As AldaNia.urlClass) Handles linkCrawler.linkExtracted
         Try
             If ishtmlsitemap = True Then
                 saveProcessedLinks(linkList(currentLink).ToString)
@@ -549,11 +549,11 @@ Public Class oldcrawler
     ''' <summary>
     ''' Skips every queued link that check rejects, recording it in sitemap.xml with the HTML sitemap
     ''' on (without it, it was recorded when found), and hands the
-    ''' first crawlable one to linkThread. When the list is used up, or checkLink_Count says Max.
+    ''' first crawlable one to linkCrawler. When the list is used up, or checkLink_Count says Max.
     ''' links is reached, nothing is handed on and the crawl ends. Once flagThreadAborted is set,
     ''' this handler no longer advances.
     ''' </summary>
-    Private Sub linkThread_processDone(ByVal result As Integer) Handles linkThread.processDone
+    Private Sub linkCrawler_processDone(ByVal result As Integer) Handles linkCrawler.processDone
         Try
             If Not flagThreadAborted Then
                 currentLink += 1
@@ -571,7 +571,7 @@ Public Class oldcrawler
                 If linkList.Count > currentLink AndAlso Not checkLink_Count() Then
 
                     linkCount += 1
-                    linkThread.SetUri = linkList(currentLink).ToString
+                    linkCrawler.SetUri = linkList(currentLink).ToString
 
                 End If
             End If

@@ -62,7 +62,7 @@ Public Class resumeCrawler
 
     Dim enableExit As Boolean = False
 
-    Private WithEvents linkThread As New crawlLink
+    Private WithEvents linkCrawler As New crawlLink
     Private printStr As String = String.Empty
     Private printFlag As Boolean = False
     Dim isAbortDone As Boolean = False
@@ -78,12 +78,12 @@ Public Class resumeCrawler
     Private Sub crawler_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             linkList.Clear()
-            If Not linkThread Is Nothing Then
-                linkThread.close()
-                linkThread = Nothing
+            If Not linkCrawler Is Nothing Then
+                linkCrawler.close()
+                linkCrawler = Nothing
             End If
             ' A paused crawl is stopped, or its suspended thread would keep the program from ending.
-            ' Its events were let go with linkThread, so the page it was fetching isn't written.
+            ' Its events were let go with linkCrawler, so the page it was fetching isn't written.
             If th IsNot Nothing AndAlso (th.ThreadState And (System.Threading.ThreadState.Suspended Or System.Threading.ThreadState.SuspendRequested)) <> 0 Then th.Abort()
             CType(Globaldata.frm, unfinishedJobs).updateProcList(projecttitle)
             If isAbortDone Then
@@ -517,18 +517,18 @@ Public Class resumeCrawler
         Try
             startingUri = New Uri(baseUri)
             linkCount = linkCount + 1
-            linkThread.SetPageTitle = PageTitle
-            linkThread.SetTotalChars = totalChars
-            linkThread.AddKeywordToPageTitle = useKeysWithTitle
+            linkCrawler.SetPageTitle = PageTitle
+            linkCrawler.SetTotalChars = totalChars
+            linkCrawler.AddKeywordToPageTitle = useKeysWithTitle
             If htmlkeywords.Trim.Length > 0 Then
-                linkThread.Keywords = htmlkeywords.Split(","c)
+                linkCrawler.Keywords = htmlkeywords.Split(","c)
             End If
-            linkThread.createHtmlPage = ishtmlsitemap
-            linkThread.useQueryString = useQuery
-            linkThread.robotsNoFollow = nofollow
-            linkThread.useMetaTags = useMeta
-            linkThread.SetTimeout = timeOut
-            linkThread.SetLogFileLocation = configfilelocation
+            linkCrawler.createHtmlPage = ishtmlsitemap
+            linkCrawler.useQueryString = useQuery
+            linkCrawler.robotsNoFollow = nofollow
+            linkCrawler.useMetaTags = useMeta
+            linkCrawler.SetTimeout = timeOut
+            linkCrawler.SetLogFileLocation = configfilelocation
             If robots Then
                 getRobot()
             End If
@@ -537,10 +537,10 @@ Public Class resumeCrawler
                 If currentLink >= linkList.Count Then
                     currentLink = linkList.Count - 1
                 End If
-                linkThread.SetUri = linkList(currentLink).ToString
+                linkCrawler.SetUri = linkList(currentLink).ToString
             Else
                 linkList.Add(startingUri)
-                linkThread.SetUri = baseUri
+                linkCrawler.SetUri = baseUri
             End If
 
 
@@ -560,7 +560,7 @@ Public Class resumeCrawler
         Dim robotContent As String
         Try
             Dim robotUri As Uri = New Uri(startingUri, "robots.txt")
-            robotContent = linkThread.Download(robotUri.ToString())
+            robotContent = linkCrawler.Download(robotUri.ToString())
             If Not robotContent Is Nothing AndAlso Not robotContent Is String.Empty Then
                 Dim Matches As MatchCollection
                 Dim StartCompile As Boolean = False
@@ -593,7 +593,7 @@ Public Class resumeCrawler
         End Try
     End Sub
 
-    Private Sub linkThread_errorOccur(ByVal err As System.Exception) Handles linkThread.errorOccur
+    Private Sub linkCrawler_errorOccur(ByVal err As System.Exception) Handles linkCrawler.errorOccur
         log.write(err.Message, configfilelocation)
     End Sub
 
@@ -603,7 +603,7 @@ Public Class resumeCrawler
     ''' when found, in storeLinkToArrayList. With nofollow set, a page that forbids following sets
     ''' flagThreadAborted, and processDone does not advance after that.
     ''' </summary>
-    Private Sub linkThread_linkExtracted(ByVal objurl As urlClass) Handles linkThread.linkExtracted
+    Private Sub linkCrawler_linkExtracted(ByVal objurl As urlClass) Handles linkCrawler.linkExtracted
         Try
 
             If ishtmlsitemap Then
@@ -631,7 +631,7 @@ Public Class resumeCrawler
     ''' passes is handed to the crawler, which later raises processDone again. When the list runs
     ''' out, or checkLink_Count says Max. links is reached, no new Uri is set and the chain ends.
     ''' </summary>
-    Private Sub linkThread_processDone(ByVal result As Integer) Handles linkThread.processDone
+    Private Sub linkCrawler_processDone(ByVal result As Integer) Handles linkCrawler.processDone
         Try
             ' Once the crawl is flagged to stop, no further links are processed.
             If flagThreadAborted = True Then Exit Sub
@@ -645,7 +645,7 @@ Public Class resumeCrawler
 
             If linkList.Count > currentLink AndAlso Not checkLink_Count() Then
                 linkCount = linkCount + 1
-                linkThread.SetUri = linkList(currentLink).ToString
+                linkCrawler.SetUri = linkList(currentLink).ToString
             End If
 
         Catch ex As Exception
