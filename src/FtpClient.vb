@@ -219,10 +219,10 @@ Public Class FtpClient
 
                     Dim subfolders() As String = System.IO.Directory.GetDirectories(uploadfolder)
                     If subfolders.Length > 0 Then
-                        For Each sf As String In subfolders
-                            If Not String.IsNullOrEmpty(sf) Then
-                                Console.WriteLine("Line 225 " & ftppath & "    " & sf)
-                                uploadFolderF(ftppath, sf, username, password)
+                        For Each subfolder As String In subfolders
+                            If Not String.IsNullOrEmpty(subfolder) Then
+                                Console.WriteLine("Line 225 " & ftppath & "    " & subfolder)
+                                uploadFolderF(ftppath, subfolder, username, password)
                             End If
                         Next
                     End If

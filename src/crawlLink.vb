@@ -649,29 +649,26 @@ Public Class crawlLink
             Dim regexScript As System.Text.RegularExpressions.Regex
             regexScript = _
                 New System.Text.RegularExpressions.Regex("<script[^>.]*>[\s\S]*?</script>", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.ExplicitCapture)
-            Dim htmlData1 As String
             ' Script, title and style blocks are removed with their content before the generic tag
             ' pass. Otherwise their inner text would survive into descriptions and keyword counts.
-            htmlData1 = regexScript.Replace(Html, " ")
+            result = regexScript.Replace(Html, " ")
 
             Dim regexTitle As System.Text.RegularExpressions.Regex
             regexTitle = _
                 New System.Text.RegularExpressions.Regex("<title[^>.]*>[\s\S]*?</title>", RegexOptions.IgnoreCase Or RegexOptions.ExplicitCapture)
-            Dim htmlData2 As String
-            htmlData2 = regexTitle.Replace(htmlData1, " ")
+            result = regexTitle.Replace(result, " ")
 
 
             Dim regexStyle As System.Text.RegularExpressions.Regex
             regexStyle = _
                 New System.Text.RegularExpressions.Regex("<style[^>.]*>[\s\S]*?</style>", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.ExplicitCapture)
-            Dim htmlData3 As String
-            htmlData3 = regexStyle.Replace(htmlData2, " ")
+            result = regexStyle.Replace(result, " ")
 
             Dim regEmbedded As System.Text.RegularExpressions.Regex
             regEmbedded = New System.Text.RegularExpressions.Regex("<(.|\n)+?>", RegexOptions.IgnoreCase)
             ' Tags become a space rather than nothing, so words on either side of a tag stay
             ' apart.
-            result = regEmbedded.Replace(htmlData3, " ")
+            result = regEmbedded.Replace(result, " ")
             result = result.Replace("<", " ")
             result = result.Replace(">", " ")
             ' Only &nbsp; is decoded, and other entities stay as written.
